@@ -1,0 +1,99 @@
+// Stand-in for the capture application (outside code, not to be had): its one XML data file,
+// holding the setup (users, document classes with form types, folder classes, batch classes)
+// and the runtime (batches made by imports). Every namespace of the stand-in reads and writes it
+// here: the file is read at login/session start and written back on change.
+//
+// Path: the environment variable GALTARIX_CAPTURE_DATA, else CaptureData.xml beside the program.
+//
+// <CaptureData NextId="1">
+//   <Setup BatchSepPatchCode="2">                          (patch code of the batch separator; none when absent)
+//     <Users><User Id="" Name="" Password="" Admin="true|false"/></Users>
+//     <FolderClasses><FolderClass Id="" Name=""><IndexFields>(Field)*</IndexFields></FolderClass></FolderClasses>
+//     <DocumentClasses>
+//       <DocumentClass Id="" Name="">
+//         <IndexFields><Field Id="" Name="" Type="" Required="true|false" Default=""/></IndexFields>
+//         <Tables><Table Name=""><Field .../></Table></Tables>
+//         <FormTypes><FormType Id="" Name=""/></FormTypes>
+//       </DocumentClass>
+//     </DocumentClasses>
+//     <BatchClasses>
+//       <BatchClass Id="" Name="" Description="" Priority="5" Published="true|false" ImageFolder="">
+//         <BatchFields><Field .../></BatchFields>
+//         <DocumentClass Name=""/>  <FolderClass Name=""/>   (the classes this batch class uses, by name)
+//         <Separation Type="None|PatchCode|FixedPages|FormId" PatchCode="2" Pages=""/>
+//       </BatchClass>
+//     </BatchClasses>
+//   </Setup>
+//   <Batches><Batch Id="" Name="" BatchClass="" Description="" Priority="" .../></Batches>
+// </CaptureData>
+// Parts add attributes they need beside these, and note them here.
+using System;
+using System.IO;
+using System.Xml;
+
+namespace Galtarix.Capture
+{
+    public static class CaptureData
+    {
+        public const string PathVariable = "GALTARIX_CAPTURE_DATA";
+
+        public static string FilePath
+        {
+            get
+            {
+                string path = Environment.GetEnvironmentVariable(PathVariable);
+                if (string.IsNullOrEmpty(path))
+                    path = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "CaptureData.xml");
+                return path;
+            }
+        }
+
+        /// <summary>Reads the data file; an absent file gives an empty setup.</summary>
+        public static XmlDocument Load()
+        {
+            XmlDocument doc = new XmlDocument();
+            if (File.Exists(FilePath))
+                doc.Load(FilePath);
+            else
+                doc.LoadXml("<CaptureData NextId=\"1\"><Setup/><Batches/></CaptureData>");
+            return doc;
+        }
+
+        public static void Save(XmlDocument doc)
+        {
+            string dir = Path.GetDirectoryName(Path.GetFullPath(FilePath));
+            Directory.CreateDirectory(dir);
+            doc.Save(FilePath);
+        }
+
+        /// <summary>The child element of that name, created when it is missing.</summary>
+        public static XmlElement Child(XmlElement parent, string name)
+        {
+            XmlElement child = parent[name];
+            if (child == null)
+                child = (XmlElement)parent.AppendChild(parent.OwnerDocument.CreateElement(name));
+            return child;
+        }
+
+        public static XmlElement Setup(XmlDocument doc) { return Child(doc.DocumentElement, "Setup"); }
+
+        public static XmlElement Batches(XmlDocument doc) { return Child(doc.DocumentElement, "Batches"); }
+
+        /// <summary>A new id, unique within the data file.</summary>
+        public static int NextId(XmlDocument doc)
+        {
+            XmlElement root = doc.DocumentElement;
+            int id;
+            if (!int.TryParse(root.GetAttribute("NextId"), out id) || id < 1)
+                id = 1;
+            foreach (XmlElement e in doc.SelectNodes("//*[@Id]"))
+            {
+                int used;
+                if (int.TryParse(e.GetAttribute("Id"), out used) && used >= id)
+                    id = used + 1;
+            }
+            root.SetAttribute("NextId", (id + 1).ToString());
+            return id;
+        }
+    }
+}
