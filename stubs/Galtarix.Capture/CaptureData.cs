@@ -8,10 +8,11 @@
 // <CaptureData NextId="1">
 //   <Setup BatchSepPatchCode="2">                          (patch code of the batch separator; none when absent)
 //     <Users><User Id="" Name="" Password="" Admin="true|false"/></Users>
+//     <FieldTypes><FieldType Id="" Name="" Type="1" Length=""/></FieldTypes>   (Type: the data type number)
 //     <FolderClasses><FolderClass Id="" Name=""><IndexFields>(Field)*</IndexFields></FolderClass></FolderClasses>
 //     <DocumentClasses>
 //       <DocumentClass Id="" Name="">
-//         <IndexFields><Field Id="" Name="" Type="" Required="true|false" Default=""/></IndexFields>
+//         <IndexFields><Field Id="" Name="" FieldType="" Required="true|false" Default=""/></IndexFields>
 //         <Tables><Table Name=""><Field .../></Table></Tables>
 //         <FormTypes><FormType Id="" Name=""/></FormTypes>
 //       </DocumentClass>
