@@ -170,8 +170,9 @@ namespace Galtarix.ObroVia
 						strDeleted = ",";
 					}
 
-					// Create the delete statement
-					string strSQL = string.Format("DELETE FROM {0} WHERE {1} IN ({2}) ",
+					// Create the delete statement (no rows: delete all rows, as below)
+					string strSQL = strList.Length == 0 ? string.Format("DELETE FROM {0}", oDataTable.TableName) :
+						string.Format("DELETE FROM {0} WHERE {1} IN ({2}) ",
 							oDataTable.TableName,
 							oDataTable.PrimaryKey[0].ColumnName,
 							strList);
@@ -190,6 +191,9 @@ namespace Galtarix.ObroVia
 					// Take each row in the table
 					foreach (DataRow oDataRow in oDataTable.Rows)
 					{
+						// Each row's condition stands in parentheses, joined with OR
+						string strRowCondition = "";
+						strDeleted = "";
 						// For each primary key element construct
 						// the where condition clause for delete
 						foreach (DataColumn oDataColumn in oDataTable.PrimaryKey)
@@ -200,11 +204,13 @@ namespace Galtarix.ObroVia
 							// Need to know if to use quotes
 							string strValue = oColumnValues.Format(oDataTable.TableName, oDataColumn.ColumnName, oColumnValue, oConnection.FormatterHelper);
 
-							strWhereCondition += strDeleted + string.Format("{0} = {1} ",
+							strRowCondition += strDeleted + string.Format("{0} = {1} ",
 								oDataColumn.ColumnName, strValue);
 
 							strDeleted = "AND ";
 						}
+						if (strRowCondition.Length > 0)
+							strWhereCondition += (strWhereCondition.Length > 0 ? "OR (" : "(") + strRowCondition + ") ";
 					}
 					// if we have a condition (we might have zero rows in the table)
 					// then delete the rows based on the primary key from which where

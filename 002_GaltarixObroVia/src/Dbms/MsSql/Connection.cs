@@ -1,0 +1,454 @@
+using System;
+using System.Collections.Generic;
+using System.Data;
+using System.Data.SqlClient;
+using Galtarix.IObroVia;
+
+namespace Galtarix.ObroVia.Dbms.MsSql
+{
+	/// <summary>
+	/// Connection to a SQL Server database through System.Data.SqlClient.
+	/// </summary>
+	internal class Connection : DorvolinConnection
+	{
+		private const int cm_nLoginFailed = 18456;
+
+		private readonly int m_nCommandTimeout;
+		private SqlTransaction m_oTransaction;
+		private string m_strConnectionString;
+
+		internal Connection(int nCommandTimeout) : this("", nCommandTimeout)
+		{
+		}
+
+		internal Connection(string strConnectionString, int nCommandTimeout)
+		{
+			m_nCommandTimeout = nCommandTimeout;
+			m_strConnectionString = strConnectionString;
+			m_oConnection = new SqlConnection(strConnectionString);
+		}
+
+		private SqlConnection SqlConnection
+		{
+			get { return (SqlConnection)m_oConnection; }
+		}
+
+		public override void Init(string strDbPath, bool bExclusive, bool bReadOnly, string strPwd)
+		{
+			try
+			{
+				SqlConnectionStringBuilder oBuilder = new SqlConnectionStringBuilder(m_strConnectionString);
+				oBuilder.InitialCatalog = strDbPath;
+				if (!string.IsNullOrEmpty(strPwd))
+					oBuilder.Password = strPwd;
+				if (bReadOnly)
+					oBuilder.ApplicationIntent = ApplicationIntent.ReadOnly;
+				SetConnectionString(oBuilder.ConnectionString);
+			}
+			catch (Exception oEx)
+			{
+				MsSqlException.Raise(ObroViaErrorEnum.E_SQLSERVER_INIT_FAILED, oEx);
+			}
+		}
+
+		public override string Name
+		{
+			get { return SqlConnection.Database; }
+		}
+
+		public override DorvolinVersionEnum Version
+		{
+			get
+			{
+				bool bOpened = !IsOpen();
+				if (bOpened)
+					Open();
+				try
+				{
+					int nMajor = int.Parse(SqlConnection.ServerVersion.Split('.')[0]);
+					if (nMajor <= 8)
+						return DorvolinVersionEnum.DORVOLIN_VERSION_SqlServer2000;
+					return nMajor == 9 ? DorvolinVersionEnum.DORVOLIN_VERSION_SqlServer2005
+						: DorvolinVersionEnum.DORVOLIN_VERSION_SqlServer2008;
+				}
+				finally
+				{
+					if (bOpened)
+						Close();
+				}
+			}
+		}
+
+		public override DorvolinEditionEnum Edition
+		{
+			get
+			{
+				// Engine edition 4 is Express (MSDE's successor)
+				IDorvolinDataReader oReader = GetDataReader("SELECT CONVERT(int, SERVERPROPERTY('EngineEdition'))");
+				try
+				{
+					return !oReader.IsEOF() && Convert.ToInt32(oReader.GetFieldValue(0)) == 4
+						? DorvolinEditionEnum.DORVOLIN_EDITION_Express : DorvolinEditionEnum.DORVOLIN_EDITION_Standard;
+				}
+				finally
+				{
+					oReader.CloseReader();
+				}
+			}
+		}
+
+		public override DorvolinConnectionTypeEnum ConnectionType
+		{
+			get { return DorvolinConnectionTypeEnum.DORVOLIN_CONNECTION_MsSql; }
+		}
+
+		public override string ConnectionString
+		{
+			get { return m_strConnectionString; }
+		}
+
+		public override IDorvolinSQLFormatterHelper FormatterHelper
+		{
+			get { return new DorvolinSqlFormatterHelper(); }
+		}
+
+		public override void Open()
+		{
+			try
+			{
+				if (m_oConnection.State == ConnectionState.Closed)
+				{
+					m_oConnection.ConnectionString = m_strConnectionString;
+					m_oConnection.Open();
+				}
+			}
+			catch (Exception oEx)
+			{
+				MsSqlException.Raise(ObroViaErrorEnum.E_DB_OPEN_FAILED, oEx);
+			}
+		}
+
+		/// <summary>
+		/// Open the connection; where the login fails, try the former passwords of the settings.
+		/// </summary>
+		/// <returns>The former password that opened it, or null when the current one did.</returns>
+		internal string OpenReTryOldPWDs()
+		{
+			if (IsOpen())
+				return null;
+			try
+			{
+				m_oConnection.ConnectionString = m_strConnectionString;
+				m_oConnection.Open();
+				return null;
+			}
+			catch (SqlException oEx)
+			{
+				if (oEx.Number != cm_nLoginFailed)
+					MsSqlException.Raise(ObroViaErrorEnum.E_DB_OPEN_FAILED, oEx);
+
+				SqlConnectionStringBuilder oBuilder = new SqlConnectionStringBuilder(m_strConnectionString);
+				foreach (string strOldPassword in new DorvolinConfig(DorvolinConfig.ActivationPassword).OldSqlPasswords)
+				{
+					oBuilder.Password = strOldPassword;
+					m_oConnection.ConnectionString = oBuilder.ConnectionString;
+					try
+					{
+						m_oConnection.Open();
+						m_strConnectionString = oBuilder.ConnectionString;
+						return strOldPassword;
+					}
+					catch (SqlException oRetry)
+					{
+						if (oRetry.Number != cm_nLoginFailed)
+							MsSqlException.Raise(ObroViaErrorEnum.E_DB_OPEN_FAILED, oRetry);
+					}
+				}
+				MsSqlException.Raise(ObroViaErrorEnum.E_DB_OPEN_FAILED, oEx);
+				return null;
+			}
+		}
+
+		public override void Create()
+		{
+			IDorvolinConfig oConfig = new DorvolinConfig(DorvolinConfig.ActivationPassword);
+			SetConnectionString(new ConnectionStringGenerator(oConfig).MasterConnectionString);
+			CreateInternal(oConfig);
+		}
+
+		/// <summary>
+		/// Create the settings' database where it does not exist and make it this connection's.
+		/// </summary>
+		internal void CreateInternal(IDorvolinConfig oConfig)
+		{
+			try
+			{
+				Open();
+				string strDatabase = oConfig.DatabaseName;
+				using (SqlCommand oCommand = NewCommand("SELECT DB_ID(@name)", CommandType.Text))
+				{
+					oCommand.Parameters.AddWithValue("@name", strDatabase);
+					if (oCommand.ExecuteScalar() is DBNull)
+						Execute("CREATE DATABASE [" + strDatabase.Replace("]", "]]") + "]", false);
+				}
+				SqlConnection.ChangeDatabase(strDatabase);
+				m_strConnectionString = new ConnectionStringGenerator(oConfig).ConnectionString;
+			}
+			catch (Exception oEx)
+			{
+				MsSqlException.Raise(ObroViaErrorEnum.E_DB_CREATE_FAILED, oEx);
+			}
+		}
+
+		public override void Close()
+		{
+			try
+			{
+				if (m_oConnection.State != ConnectionState.Closed)
+					m_oConnection.Close();
+			}
+			catch (Exception oEx)
+			{
+				MsSqlException.Raise(ObroViaErrorEnum.E_DB_CLOSE_FAILED, oEx);
+			}
+		}
+
+		public override bool IsOpen()
+		{
+			return m_oConnection.State == ConnectionState.Open;
+		}
+
+		public override void BeginTransaction()
+		{
+			if (null != m_oTransaction)
+				MsSqlException.Raise(ObroViaErrorEnum.E_DB_NO_NESTED_TRANSACTIONS);
+			try
+			{
+				m_oTransaction = SqlConnection.BeginTransaction();
+			}
+			catch (Exception oEx)
+			{
+				MsSqlException.Raise(ObroViaErrorEnum.E_DB_TRANSACTION_BEGIN_FAILED, oEx);
+			}
+		}
+
+		public override void CommitTransaction()
+		{
+			if (null == m_oTransaction)
+				MsSqlException.Raise(ObroViaErrorEnum.E_DB_NO_TRANSACTION);
+			try
+			{
+				m_oTransaction.Commit();
+				m_oTransaction = null;
+			}
+			catch (Exception oEx)
+			{
+				MsSqlException.Raise(ObroViaErrorEnum.E_DB_TRANSACTION_COMMIT_FAILED, oEx);
+			}
+		}
+
+		public override void RollbackTransaction()
+		{
+			if (null == m_oTransaction)
+				MsSqlException.Raise(ObroViaErrorEnum.E_DB_NO_TRANSACTION);
+			try
+			{
+				m_oTransaction.Rollback();
+			}
+			catch (Exception oEx)
+			{
+				MsSqlException.Raise(ObroViaErrorEnum.E_DB_TRANSACTION_ROLLBACK_FAILED, oEx);
+			}
+			finally
+			{
+				m_oTransaction = null;
+			}
+		}
+
+		public override bool IsInTransaction()
+		{
+			return null != m_oTransaction;
+		}
+
+		public override void SetConnection(object oConnection)
+		{
+			SqlConnection oSqlConnection = oConnection as SqlConnection;
+			if (null == oSqlConnection)
+				MsSqlException.Raise(ObroViaErrorEnum.E_NOT_IMPLEMENTED);
+			m_oConnection = oSqlConnection;
+			m_strConnectionString = oSqlConnection.ConnectionString;
+		}
+
+		public override int Execute(string strSQL, bool bWantReturn)
+		{
+			SqlCommand oCommand = NewCommand(strSQL, CommandType.Text);
+			try
+			{
+				return oCommand.ExecuteNonQuery();
+			}
+			catch (Exception oEx)
+			{
+				MsSqlException.Raise(ObroViaErrorEnum.E_SQL_EXEC_FAILED, oEx, oCommand);
+				return 0;
+			}
+		}
+
+		public override int ExecuteStoredProc(string strName, IDorvolinParameterList oParameterList, bool bWantReturn,
+			bool bExplicitLocking)
+		{
+			SqlCommand oCommand = NewCommand(strName, CommandType.StoredProcedure, oParameterList);
+			try
+			{
+				return oCommand.ExecuteNonQuery();
+			}
+			catch (Exception oEx)
+			{
+				MsSqlException.Raise(ObroViaErrorEnum.E_STORED_PROC_EXEC_FAILED, oEx, oCommand);
+				return 0;
+			}
+		}
+
+		/// <summary>
+		/// Change a login's password (sp_password); the connection opens with the new one hereafter.
+		/// </summary>
+		public override void ChangePassword(string strUserID, string strOld, string strNew)
+		{
+			SqlCommand oCommand = NewCommand("sp_password", CommandType.StoredProcedure);
+			try
+			{
+				oCommand.Parameters.AddWithValue("@old", strOld);
+				oCommand.Parameters.AddWithValue("@new", strNew);
+				oCommand.Parameters.AddWithValue("@loginame", strUserID);
+				oCommand.ExecuteNonQuery();
+
+				SqlConnectionStringBuilder oBuilder = new SqlConnectionStringBuilder(m_strConnectionString);
+				if (string.Equals(oBuilder.UserID, strUserID, StringComparison.OrdinalIgnoreCase))
+				{
+					oBuilder.Password = strNew;
+					m_strConnectionString = oBuilder.ConnectionString;
+				}
+			}
+			catch (Exception oEx)
+			{
+				MsSqlException.Raise(ObroViaErrorEnum.E_STORED_PROC_EXEC_FAILED, oEx, oCommand);
+			}
+		}
+
+		public override IDorvolinDataReader GetDataReader(string strSQL)
+		{
+			return Reader(NewCommand(strSQL, CommandType.Text));
+		}
+
+		public override IDorvolinDataReader GetDataReaderFromStoredPro(string strName, IDorvolinParameterList oParameterList,
+			bool bExplicitLocking)
+		{
+			return Reader(NewCommand(strName, CommandType.StoredProcedure, oParameterList));
+		}
+
+		/// <summary>Rows of a table-valued function called with the parameters in their order.</summary>
+		public override IDorvolinDataReader GetDataReaderFromFunction(string strName, IDorvolinParameterList oParameterList)
+		{
+			List<string> oNames = new List<string>();
+			for (int i = 0; i < oParameterList.Count; i++)
+				oNames.Add(oParameterList[i].Name);
+			string strSQL = string.Format("SELECT * FROM {0}({1})", strName, string.Join(",", oNames.ToArray()));
+			return Reader(NewCommand(strSQL, CommandType.Text, oParameterList));
+		}
+
+		/// <summary>Consistency check (DBCC CHECKDB): the objects it finds at fault.</summary>
+		public override string[] Check()
+		{
+			List<string> oFaults = new List<string>();
+			IDorvolinDataReader oReader = GetDataReader("DBCC CHECKDB WITH TABLERESULTS, NO_INFOMSGS");
+			while (!oReader.IsEOF())
+			{
+				oFaults.Add(oReader.GetFieldValue("ObjectName") + ": " + oReader.GetFieldValue("MessageText"));
+				oReader.MoveNextRow();
+			}
+			oReader.CloseReader();
+			return oFaults.ToArray();
+		}
+
+		public override void Repair()
+		{
+			string strDatabase = Quote(SqlConnection.Database);
+			Execute("ALTER DATABASE " + strDatabase + " SET SINGLE_USER WITH ROLLBACK IMMEDIATE", false);
+			try
+			{
+				Execute("DBCC CHECKDB (" + strDatabase + ", REPAIR_REBUILD)", false);
+			}
+			finally
+			{
+				Execute("ALTER DATABASE " + strDatabase + " SET MULTI_USER", false);
+			}
+		}
+
+		public override void Compact()
+		{
+			Execute("DBCC SHRINKDATABASE (" + Quote(SqlConnection.Database) + ")", false);
+		}
+
+		public override string[] GetSchema()
+		{
+			return new SchemaGetter(this).GetSchema();
+		}
+
+		/// <summary>Drop this connection's database, from master; the connection must be closed.</summary>
+		public override void DeleteDatabase()
+		{
+			SqlConnectionStringBuilder oBuilder = new SqlConnectionStringBuilder(m_strConnectionString);
+			string strDatabase = oBuilder.InitialCatalog;
+			oBuilder.InitialCatalog = "master";
+			using (Connection oMaster = new Connection(oBuilder.ConnectionString, m_nCommandTimeout))
+			{
+				oMaster.Open();
+				oMaster.Execute("DROP DATABASE " + Quote(strDatabase), false);
+				oMaster.Close();
+			}
+		}
+
+		private void SetConnectionString(string strConnectionString)
+		{
+			m_strConnectionString = strConnectionString;
+			if (m_oConnection.State == ConnectionState.Closed)
+				m_oConnection.ConnectionString = strConnectionString;
+		}
+
+		private IDorvolinDataReader Reader(SqlCommand oCommand)
+		{
+			try
+			{
+				return new DorvolinDataReader(oCommand.ExecuteReader());
+			}
+			catch (Exception oEx)
+			{
+				MsSqlException.Raise(ObroViaErrorEnum.E_GET_DATAREADER_FAILED, oEx, oCommand);
+				return null;
+			}
+		}
+
+		private SqlCommand NewCommand(string strText, CommandType eType)
+		{
+			SqlCommand oCommand = new SqlCommand(strText, SqlConnection, m_oTransaction);
+			oCommand.CommandType = eType;
+			oCommand.CommandTimeout = m_nCommandTimeout;
+			return oCommand;
+		}
+
+		private SqlCommand NewCommand(string strText, CommandType eType, IDorvolinParameterList oParameterList)
+		{
+			SqlCommand oCommand = NewCommand(strText, eType);
+			for (int i = 0; i < oParameterList.Count; i++)
+			{
+				IDorvolinParameter oParameter = oParameterList[i];
+				oCommand.Parameters.AddWithValue(oParameter.Name, SqlFormatter.FormatParameter(oParameter));
+			}
+			return oCommand;
+		}
+
+		private static string Quote(string strName)
+		{
+			return "[" + strName.Replace("]", "]]") + "]";
+		}
+	}
+}

@@ -1,5 +1,0 @@
-Public Class T
-    <Fact> Public Sub Works()
-        Assert.Equal(2, 1 + 1)
-    End Sub
-End Class
