@@ -541,7 +541,7 @@ Friend Class frmMain
             Dim fi As System.IO.FileInfo = New System.IO.FileInfo(System.Reflection.Assembly.GetExecutingAssembly.Location)
             Helper.ShowHelp(System.IO.Path.Combine(fi.DirectoryName, "SepHelp.chm"), lContextID)
         Finally
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(Helper)
+            If System.Runtime.InteropServices.Marshal.IsComObject(Helper) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(Helper)
         End Try
     End Sub
 
@@ -678,7 +678,7 @@ Friend Class frmMain
     End Function
 
     Private Function InchesToPixels(ByVal inches As Single, ByVal dpi As Single) As Single
-        Return inches * 100 / dpi
+        Return inches * dpi / 100
     End Function
 
     Private Function PixelsToInches(ByVal pixels As Single, ByVal dpi As Single) As Single
@@ -717,6 +717,8 @@ Friend Class frmMain
                 End If
 
                 Try
+                    ' Mono's preview leaves its own controller on the document: print to the printer.
+                    printDocument.PrintController = New Drawing.Printing.StandardPrintController()
                     printDocument.Print()
                 Finally
                     m_printing = False

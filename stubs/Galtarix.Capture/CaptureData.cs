@@ -22,12 +22,25 @@
 //         <BatchFields><Field .../></BatchFields>
 //         <DocumentClass Name=""/>  <FolderClass Name=""/>   (the classes this batch class uses, by name)
 //         <Separation Type="None|PatchCode|FixedPages|FormId" PatchCode="2" Pages=""/>
+//         <User Name=""/>*                                  (users assigned to this batch class; DBCopy rights)
 //       </BatchClass>
 //     </BatchClasses>
+//     <SiteProfiles><SiteProfile Id="" Name="" .../></SiteProfiles>   (Capture Network Server profiles; ImportExport)
 //   </Setup>
 //   <Batches><Batch Id="" Name="" BatchClass="" Description="" Priority="" .../></Batches>
 // </CaptureData>
+// Imports (AscentCaptureModule, part 005): <ACConfig><ScanProcessInterval>minutes</ScanProcessInterval></ACConfig>
+// under CaptureData (ACConfig.Read); index Field/@Total="true" (expected batch totals); the batch:
+//   <Batch ... State="Open|Ready" SingleDocProcessing=""><BatchFields/ExpectedBatchTotals>(Field Name Value)*</..>
+//     <Pages>(Page Id ImportFile File FilePage OriginalFileName)*</Pages>   (loose; File: the copy in <server>/Images/<batch Id>/)
+//     <Documents><Document Id FormType DocumentClass Folder="folder Id"><IndexFields/><Tables><Table Name><Row>(Field)*</Row>
+//       </Table></Tables><Pages/></Document></Documents>   <Folders><Folder Id FolderClass><IndexFields/>(Folder)*</Folder></Folders>
 // Parts add attributes they need beside these, and note them here.
+// Semaphores (CaptureDataObjects): lock files "<data file>.locks/<Class>.<Id>.lock" holding the holder's process id.
+// Separator sheets (AbsDB.SepSheet.cs, part 001): BatchClass/@LastPublished (xs:dateTime); BatchClass/IndexFields/Field
+//   (batch-level index fields); Separation/@Recognizer="Standard|SepSheet" (the recognizer that reads PatchCode, a
+//   mask: 1 Patch 3, 2 Patch 2, 4 Patch T, 8 Patch 1, 16 Patch 4, 32 Patch 6) and @FormIdMethod (2: form by separator sheet).
+// Field/@FieldType names a FieldType (DBCopy). Sample pages of a form type: <server path>/SamplePages/<FormType Id>/.
 using System;
 using System.IO;
 using System.Xml;
