@@ -7,8 +7,8 @@ Partial Class frmAdobeAcrobatSetup
 			If Not components Is Nothing Then
 				components.Dispose()
 			End If
-            If Not m_Notifier Is Nothing Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(m_Notifier)
-            If Not m_oPdfFront Is Nothing Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(m_oPdfFront)
+            If Not m_Notifier Is Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(m_Notifier) Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(m_Notifier)
+            If Not m_oPdfFront Is Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(m_oPdfFront) Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(m_oPdfFront)
         End If
 		MyBase.Dispose(Disposing)
 	End Sub
