@@ -121,5 +121,49 @@ namespace Galtarix.DBCopy
         public virtual extern void set_SaveAcisIdMap([In, Out] ref bool p0);
         [MethodImpl(MethodImplOptions.InternalCall), SpecialName, DispId(0x6803003a)]
         public virtual extern void set_UseUniversalFormat([In, Out] ref bool p0);
+        [MethodImpl(MethodImplOptions.InternalCall), SpecialName, DispId(0x68030013)]
+        public virtual extern void set_LogFile([In, Out, MarshalAs(UnmanagedType.BStr)] ref string p0);
+        [MethodImpl(MethodImplOptions.InternalCall), SpecialName, DispId(0x68030012)]
+        public virtual extern void set_Cancel([In, Out] ref bool p0);
+        [MethodImpl(MethodImplOptions.InternalCall), SpecialName, DispId(0x68030011)]
+        public virtual extern void set_TransferMode([In, Out] ref DorvolinAcTransferModes p0);
+        [MethodImpl(MethodImplOptions.InternalCall), SpecialName, DispId(0x6803000B)]
+        public virtual extern void set_SourceExternalFilesPath([In, Out, MarshalAs(UnmanagedType.BStr)] ref string p0);
+        [MethodImpl(MethodImplOptions.InternalCall), SpecialName, DispId(0x6803000A)]
+        public virtual extern void set_DestExternalFilesPath([In, Out, MarshalAs(UnmanagedType.BStr)] ref string p0);
+        [MethodImpl(MethodImplOptions.InternalCall), SpecialName, DispId(0x68030009)]
+        public virtual extern void set_SourceOcrDictionaryPath([In, Out, MarshalAs(UnmanagedType.BStr)] ref string p0);
+        [MethodImpl(MethodImplOptions.InternalCall), SpecialName, DispId(0x68030008)]
+        public virtual extern void set_DestOcrDictionaryPath([In, Out, MarshalAs(UnmanagedType.BStr)] ref string p0);
+        [DispId(0x68030006)]
+        public virtual extern Galtarix.VBA.Interop.Collection BatchDefsModified {
+            [MethodImpl(MethodImplOptions.InternalCall), DispId(0x68030006)]
+            [return: MarshalAs(UnmanagedType.Interface)]
+            get;
+        }
+        [MethodImpl(MethodImplOptions.InternalCall), SpecialName, DispId(0x68030005)]
+        public virtual extern void set_CheckConsistency([In, Out] ref bool p0);
+        [DispId(0x68030004)]
+        public virtual extern Galtarix.VBA.Interop.Collection DocIDs {
+            [MethodImpl(MethodImplOptions.InternalCall), DispId(0x68030004)]
+            [return: MarshalAs(UnmanagedType.Interface)]
+            get;
+        }
+        [MethodImpl(MethodImplOptions.InternalCall), SpecialName, DispId(0x68030003)]
+        public virtual extern void set_DatabaseType([In, Out] ref DorvolinAcDatabaseType p0);
+        [MethodImpl(MethodImplOptions.InternalCall), SpecialName, DispId(0x68030002)]
+        public virtual extern void set_DataDefinitionType([In, Out] ref DorvolinAcXmlDataDefType p0);
+        [MethodImpl(MethodImplOptions.InternalCall), SpecialName, DispId(0x68030001)]
+        public virtual extern void set_ExportDataDefinitionFile([In, Out, MarshalAs(UnmanagedType.BStr)] ref string p0);
+        [MethodImpl(MethodImplOptions.InternalCall), SpecialName, DispId(0x68030000)]
+        public virtual extern void set_ExportDocDataDefinitionFile([In, Out, MarshalAs(UnmanagedType.BStr)] ref string p0);
+        [DispId(0x68030057)]
+        public virtual extern bool RemoteSite {
+            [MethodImpl(MethodImplOptions.InternalCall), DispId(0x68030057)]
+            get;
+            [MethodImpl(MethodImplOptions.InternalCall), DispId(0x68030057)]
+            [param: In]
+            set;
+        }
     }
 }

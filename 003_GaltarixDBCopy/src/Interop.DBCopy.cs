@@ -14,7 +14,7 @@ namespace Galtarix.DBCopy
     [Guid("AE166EC6-7BDE-4ED4-9DD6-0683C5B0D7B5")]
     [TypeLibType(TypeLibTypeFlags.FDispatchable)]
     [ComImport()]
-    public interface clsRegionalConverter___v3
+    public interface clsRegionalConverter
     {
         
         [DispId(0x68030007)]

@@ -8,7 +8,8 @@ namespace Galtarix.DBCopy
     using System.Runtime.InteropServices;
 
     [ComImport, Guid("2653D6C5-6389-4BD6-BC48-35067EAA4DD5"), TypeLibType(TypeLibTypeFlags.FDispatchable), ComConversionLoss]
-    public interface DbXmlConverter___v1
+    [CoClass(typeof(DbXmlConverterClass))]
+    public interface DbXmlConverter : _DbXmlConverter, __DbXmlConverter_Event
     {
                 [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(0x60030018)]
         void Initialize([MarshalAs(UnmanagedType.Interface), In, Out] ref KdoDatabase oKdoDb);

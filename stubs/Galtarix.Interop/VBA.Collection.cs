@@ -1,0 +1,56 @@
+// Stand-in for the VBA Collection (outside code, a COM class of the VBA library): over
+// Microsoft.VisualBasic.Collection, 1-based, items found by position or by key.
+using System.Collections;
+
+namespace Galtarix.VBA.Interop
+{
+    public class Collection : IEnumerable
+    {
+        private readonly Microsoft.VisualBasic.Collection m_oItems = new Microsoft.VisualBasic.Collection();
+
+        public void Add(object Item, string Key = null, object Before = null, object After = null)
+        {
+            m_oItems.Add(Item, Key, Before, After);
+        }
+
+        public int Count
+        {
+            get { return m_oItems.Count; }
+        }
+
+        public object this[int Index]
+        {
+            get { return m_oItems[Index]; }
+        }
+
+        public object this[string Key]
+        {
+            get { return m_oItems[Key]; }
+        }
+
+        public bool Contains(string Key)
+        {
+            return m_oItems.Contains(Key);
+        }
+
+        public void Remove(int Index)
+        {
+            m_oItems.Remove(Index);
+        }
+
+        public void Remove(string Key)
+        {
+            m_oItems.Remove(Key);
+        }
+
+        public void Clear()
+        {
+            m_oItems.Clear();
+        }
+
+        public IEnumerator GetEnumerator()
+        {
+            return m_oItems.GetEnumerator();
+        }
+    }
+}
