@@ -163,7 +163,7 @@ Public Class LogTraceListener
             ' The two-digit year and month form the name, giving one file per calendar month in
             ' the given folder, named XML_yyMM.txt.
             Dim strMonth As String = DateTime.Today.ToString("yyMM")
-            m_strFileName = String.Format("{0}\XML_{1}.txt", strPath, strMonth)
+            m_strFileName = IO.Path.Combine(strPath, String.Format("XML_{0}.txt", strMonth))
             bFound = True
         End If
         Return bFound

@@ -125,12 +125,11 @@ Friend Class clsFileCache
       strRelativeImageFilePath = oBatchElement.RelativeImageFilePath
       If oBatchElement.RelativeImageFilePathSpecified Then
          If Right(strXmlFilePath, 1) <> "\" Then
-            strRelativeImageFilePath = strXmlFilePath & "\" & strRelativeImageFilePath
+            strRelativeImageFilePath = System.IO.Path.Combine(strXmlFilePath, strRelativeImageFilePath)
          Else
             strRelativeImageFilePath = strXmlFilePath & strRelativeImageFilePath
          End If
-         ' ExtractFiles adds a backslash before each name, so D:\in and img\ give
-         ' D:\in\img\p1.tif.
+         ' ExtractFiles joins each name to this folder, so /in and img/ give /in/img/p1.tif.
          If strRelativeImageFilePath <> "" Then
             If Right(strRelativeImageFilePath, 1) = "\" Then
                strRelativeImageFilePath = Left(strRelativeImageFilePath, Len(strRelativeImageFilePath) - 1)
@@ -341,7 +340,7 @@ Err_Renamed:
             oFile.OriginalFileName = oPage.OriginalFileName
          End If
          If strRelativeImageFilePath <> "" Then
-            oFile.ImportedFileName = strRelativeImageFilePath & "\" & oFile.ImportedFileName
+            oFile.ImportedFileName = System.IO.Path.Combine(strRelativeImageFilePath, oFile.ImportedFileName)
          End If
          Me.m_oCachedFiles.Add(oFile)
       Next

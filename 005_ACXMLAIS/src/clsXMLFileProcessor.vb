@@ -346,7 +346,7 @@ Partial Public Class clsXMLFileProcessor
                                 nRetry += 1
                                 ' The application object returned here is released at once; this
                                 ' login only validates the default user and password.
-                                Marshal.FinalReleaseComObject(m_oImportLogin.Login(m_strDefUserID, m_strDefPassword))
+                                Utility.FinalReleaseComObject(m_oImportLogin.Login(m_strDefUserID, m_strDefPassword))
                                 Exit Do
                             Catch ex As COMException
                                 Threading.Thread.Sleep(300)
@@ -522,6 +522,7 @@ Partial Public Class clsXMLFileProcessor
     ''' file afterwards.
     ''' </summary>
     Private Sub FileProcess()
+        m_bCancel = False
         m_bFileError = False
         m_bBatchProcessed = False
         m_oFileCache.ClearCache(True)
@@ -807,7 +808,7 @@ ExpectedBatchTotalsError:
             'We want to reuse existing rows or add them if there are more
             'rows in the AutoImp.xml than there exist
             If (lPosition > lToDelete) Then
-                oTable.AddTableRow(oTable.TableRows.Item(lPosition - 1))
+                oTable.AddTableRow(If(lPosition > 1, oTable.TableRows.Item(lPosition - 1), Nothing))
 
             End If
 
@@ -952,7 +953,7 @@ ExpectedBatchTotalsError:
     ''' </summary>
     Private Sub ErrorThrow(ByVal lErrorCode As DorvolinAIErr, Optional ByVal strMessage As String = "")
         m_bFileError = True
-        Err.Raise(lErrorCode + 9000, strMessage)
+        Err.Raise(lErrorCode + 9000, , strMessage)
     End Sub
     Private Function IsOurException(ByVal lErrorCode As Integer) As Boolean
         ' Inclusive range 9000 to 9031.
@@ -1014,14 +1015,14 @@ ExpectedBatchTotalsError:
         ret = ReadFile(hFileHandle, strFileData, lFileLen, lNumOfBytesRead, 0)
 
         If Not ret Then
-            Err.Raise(9015, New System.ComponentModel.Win32Exception(Err.LastDllError).Message)
+            Err.Raise(9015, , New System.ComponentModel.Win32Exception(Err.LastDllError).Message)
         Else
             ' The bytes are copied into the per-instance temp file and the XML is loaded from
             ' there, because the source stays open for writing until the error information has
             ' been written back.
             Dim hFileHandleTemp As SafeFileHandle = CreateFile(m_strTempFile, GENERIC_WRITE, FILE_SHARE_READ Or FILE_SHARE_WRITE, 0, CREATE_ALWAYS, FILE_FLAG_SEQUENTIAL_SCAN, 0)
             If hFileHandleTemp.IsInvalid Then 'did not open
-                Err.Raise(9015, New System.ComponentModel.Win32Exception(Err.LastDllError).Message)
+                Err.Raise(9015, , New System.ComponentModel.Win32Exception(Err.LastDllError).Message)
             Else
                 Try
                     Dim lNumberOfBytesWritten As Integer
@@ -1034,7 +1035,7 @@ ExpectedBatchTotalsError:
                     ret = WriteFile(hFileHandleTemp, strFileData, lFileLen, lNumberOfBytesWritten, 0)
 
                     If Not ret Then
-                        Err.Raise(9015, New System.ComponentModel.Win32Exception(Err.LastDllError).Message)
+                        Err.Raise(9015, , New System.ComponentModel.Win32Exception(Err.LastDllError).Message)
                     End If
                 Finally
                     hFileHandleTemp.Dispose()

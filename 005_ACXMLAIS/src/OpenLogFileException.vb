@@ -1,0 +1,14 @@
+''' <summary>
+''' Thrown when the log file cannot be opened or created.
+''' </summary>
+Public Class OpenLogFileException
+    Inherits Exception
+
+    Public Sub New(ByVal message As String)
+        MyBase.New(message)
+    End Sub
+
+    Public Sub New(ByVal message As String, ByVal innerException As Exception)
+        MyBase.New(message, innerException)
+    End Sub
+End Class
