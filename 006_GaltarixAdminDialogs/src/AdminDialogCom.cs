@@ -28,7 +28,7 @@ namespace Galtarix.AdminDialogs
             {
                 if (oAdSession != null)
                 {
-                    Marshal.ReleaseComObject(oAdSession);
+                    if (Marshal.IsComObject(oAdSession)) Marshal.ReleaseComObject(oAdSession);
                     oAdSession = null;
                 }
             }
@@ -50,7 +50,7 @@ namespace Galtarix.AdminDialogs
             {
                 if (oAdSession != null)
                 {
-                    Marshal.ReleaseComObject(oAdSession);
+                    if (Marshal.IsComObject(oAdSession)) Marshal.ReleaseComObject(oAdSession);
                     oAdSession = null;
                 }
             }

@@ -20,19 +20,19 @@ namespace Galtarix.AdminDialogs
 
             if (m_oKdbObj != null)
             {
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oKdbObj);
+                if (System.Runtime.InteropServices.Marshal.IsComObject(m_oKdbObj)) System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oKdbObj);
                 m_oKdbObj = null;
             }
 
             if (m_oBatchClasses != null)
             {
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oBatchClasses);
+                if (System.Runtime.InteropServices.Marshal.IsComObject(m_oBatchClasses)) System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oBatchClasses);
                 m_oBatchClasses = null;
             }
 
             if (m_oAdminSession != null)
             {
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oAdminSession);
+                if (System.Runtime.InteropServices.Marshal.IsComObject(m_oAdminSession)) System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oAdminSession);
                 m_oAdminSession = null;
             }
 

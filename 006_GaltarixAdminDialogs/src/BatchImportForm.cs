@@ -136,7 +136,7 @@ namespace Galtarix.AdminDialogs
 				nBatchClasses = InitAvailableBCList();
 				if (nBatchClasses < 1 && !bKCNSEnable && !bUserProfEnable)
 				{
-					Utility.ShowExclamationBox(AdminDialogResources.NoBatchClasses);
+					Utility.ShowExclamationBox(String.Format(AdminDialogResources.NoBatchClasses, Environment.NewLine));
 				}
 			}
 			catch (System.Runtime.InteropServices.COMException exc)
@@ -474,7 +474,7 @@ namespace Galtarix.AdminDialogs
 			//Release KDB object
 			if (m_oKdbObj != null)
 			{
-				System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oKdbObj);
+				if (System.Runtime.InteropServices.Marshal.IsComObject(m_oKdbObj)) System.Runtime.InteropServices.Marshal.ReleaseComObject(m_oKdbObj);
 				m_oKdbObj = null;
 			}
 
