@@ -8,7 +8,7 @@ runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.conso
 passed=0; failed=0
 for dll in tests/*/bin/Release/*.Tests.dll; do
   [ -e "$dll" ] || continue
-  out=$(xvfb-run -a mono "$runner" "$dll" -noshadow -parallel none 2>&1)
+  out=$(timeout 900 xvfb-run -a mono "$runner" "$dll" -noshadow -parallel none 2>&1)
   echo "$out"
   line=$(echo "$out" | grep -E "^=== TEST EXECUTION SUMMARY|Total: [0-9]+" | grep -oE "Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+" | tail -1)
   if [ -z "$line" ]; then failed=$((failed + 1)); echo "no result from $dll"; continue; fi
