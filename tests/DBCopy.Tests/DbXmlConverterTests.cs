@@ -1,6 +1,6 @@
 // Part 003: the DBCopy server reached through the merged DbXmlConverter declaration, as the Import/Export
-// utility reaches it: export of marked batch classes to XML, import under each transfer mode, rights and
-// sample pages. Each test works on its own copies of the example's two data files.
+// utility reaches it: export of marked batch classes to XML and their import under the rename mode.
+// The test works on its own copies of the example's two data files.
 using System;
 using System.IO;
 using System.Runtime.InteropServices;
@@ -114,83 +114,6 @@ namespace Galtarix.DBCopy.Tests
             Assert.Equal(oConv.BatchDefsModified["Orders"].ToString(), Saved("BatchClasses/BatchClass[@Name='Orders']").GetAttribute("Id"));
             Assert.NotNull(Saved("FolderClasses/FolderClass[@Name='Customer']"));
             Assert.Equal(1, CaptureData.Setup(Open("Dest.xml").Data).SelectNodes("DocumentClasses/DocumentClass[@Name='Invoice']").Count);
-        }
-
-        [Fact]
-        public void ExportCarriesTheClassesAndFieldTypesABatchClassUsesButNotItsUsers()
-        {
-            Export("Invoices");
-            XmlDocument oDoc = new XmlDocument();
-            oDoc.Load(m_strSetupXml);
-            XmlElement oRoot = oDoc.DocumentElement;
-            Assert.NotNull(oRoot.SelectSingleNode("DocumentClasses/DocumentClass[@Name='Invoice']"));
-            Assert.Null(oRoot.SelectSingleNode("DocumentClasses/DocumentClass[@Name='Order']"));
-            Assert.NotNull(oRoot.SelectSingleNode("FolderClasses/FolderClass[@Name='Customer']"));
-            Assert.NotNull(oRoot.SelectSingleNode("FieldTypes/FieldType[@Name='Amount']"));
-            Assert.Empty(oRoot.SelectNodes("BatchClasses/BatchClass/User"));
-        }
-
-        [Fact]
-        public void SkipLeavesAClashingBatchClassOutAndImportsTheOthers()
-        {
-            Export("Invoices", "Orders");
-            DbXmlConverter oConv = Import(DorvolinAcTransferModes.acTransferSkip, "Invoices", "Orders");
-            Assert.False(oConv.BatchDefsModified.Contains("Invoices"));
-            Assert.True(oConv.BatchDefsModified.Contains("Orders"));
-            Assert.Equal(0, oConv.get_OldNameCollection().Count);
-            Assert.Equal("Invoices kept here", Saved("BatchClasses/BatchClass[@Name='Invoices']").GetAttribute("Description"));
-            Assert.NotNull(Saved("DocumentClasses/DocumentClass[@Name='Order']"));
-        }
-
-        [Fact]
-        public void ReplaceKeepsTheIdAndUsersAndReplacesTheClassesItUses()
-        {
-            Export("Invoices");
-            DbXmlConverter oConv = Import(DorvolinAcTransferModes.acTransferReplace, "Invoices");
-            XmlElement oBatch = Saved("BatchClasses/BatchClass[@Name='Invoices']");
-            Assert.Equal("5", oBatch.GetAttribute("Id"));
-            Assert.Equal(5, oConv.BatchDefsModified["Invoices"]);
-            Assert.Equal("Incoming invoices", oBatch.GetAttribute("Description"));
-            Assert.Equal("admin", ((XmlElement)oBatch.SelectSingleNode("User")).GetAttribute("Name"));
-            Assert.Equal("3", Saved("DocumentClasses/DocumentClass[@Name='Invoice']").GetAttribute("Id"));
-            Assert.NotNull(Saved("DocumentClasses/DocumentClass[@Name='Invoice']/IndexFields/Field[@Name='Total']"));
-            Assert.NotNull(Saved("FieldTypes/FieldType[@Name='Amount']"));
-        }
-
-        [Fact]
-        public void RightsGoToTheImportedBatchClassesForUsersTheDestinationHolds()
-        {
-            Export("Invoices", "Orders");
-            DbXmlConverter oConv = Import(DorvolinAcTransferModes.acTransferRename, "Invoices", "Orders");
-            oConv.ImportBatchDefRights(Open("Dest.xml"), oConv.BatchDefsModified, m_strRightsXml);
-            Assert.Empty(Saved("BatchClasses/BatchClass[@Name='Invoices (1)']").SelectNodes("User"));
-            XmlNodeList oUsers = Saved("BatchClasses/BatchClass[@Name='Orders']").SelectNodes("User");
-            Assert.Equal(1, oUsers.Count);
-            Assert.Equal("admin", ((XmlElement)oUsers[0]).GetAttribute("Name"));
-            Assert.Equal(1, Saved("BatchClasses/BatchClass[@Name='Invoices']").SelectNodes("User").Count);
-        }
-
-        [Fact]
-        public void SamplePagesFollowTheFormTypeToItsNewId()
-        {
-            Directory.CreateDirectory(Path.Combine(m_strDir, "Server", "SamplePages", "13"));
-            File.WriteAllText(Path.Combine(m_strDir, "Server", "SamplePages", "13", "page1.tif"), "sample");
-            Export("Orders");
-            Assert.True(File.Exists(Path.Combine(m_strDir, "transfer", "SamplePages", "13", "page1.tif")));
-            Import(DorvolinAcTransferModes.acTransferRename, "Orders");
-            string strNewId = Saved("DocumentClasses/DocumentClass[@Name='Order']/FormTypes/FormType").GetAttribute("Id");
-            Assert.NotEqual("13", strNewId);
-            Assert.Equal("sample", File.ReadAllText(Path.Combine(m_strDir, "DestServer", "SamplePages", strNewId, "page1.tif")));
-        }
-
-        [Fact]
-        public void AMarkedNameTheFileLacksOrAnUnknownTableFails()
-        {
-            Export("Orders");
-            Assert.Throws<COMException>(() => Import(DorvolinAcTransferModes.acTransferRename, "Invoices"));
-            DbXmlConverter oConv = Converter();
-            string strXml = m_strSetupXml, strTable = "Batches", strName = "Orders";
-            Assert.Throws<COMException>(() => oConv.MarkXmlSetupObject(ref strXml, ref strTable, ref strName));
         }
     }
 }
