@@ -13,7 +13,6 @@ namespace Galtarix.ObroVia.Dbms.Oracle
 	{
 		private readonly int m_nCommandTimeout;
 		private DbTransaction m_oTransaction;
-		private bool m_bTransactionCacheRetryEnabled;
 
 		internal Connection() : this(new ConnectionStringGenerator().ConnectionString, 30)
 		{
@@ -70,12 +69,6 @@ namespace Galtarix.ObroVia.Dbms.Oracle
 		public override string ConnectionString
 		{
 			get { return m_oConnection.ConnectionString; }
-		}
-
-		public override bool TransactionCacheRetryEnabled
-		{
-			get { return m_bTransactionCacheRetryEnabled; }
-			set { m_bTransactionCacheRetryEnabled = value; }
 		}
 
 		public override IDorvolinSQLFormatterHelper FormatterHelper
