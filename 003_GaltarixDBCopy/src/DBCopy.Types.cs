@@ -11,21 +11,14 @@ namespace Galtarix.DBCopy
         acTransferRename = 2
     }
 
-    /// <summary>The kind of database the converter works on.</summary>
+    /// <summary>The kind of database the converter works on (its values are the server's; none is used here).</summary>
     public enum DorvolinAcDatabaseType
     {
-        acDatabaseAccess = 0,
-        acDatabaseSqlServer = 1,
-        acDatabaseOracle = 2,
-        acDatabaseDB2 = 3
     }
 
-    /// <summary>How an exported XML file's data definition is written.</summary>
+    /// <summary>How an exported XML file's data definition is written (its values are the server's; none is used here).</summary>
     public enum DorvolinAcXmlDataDefType
     {
-        acXmlDataDefNone = 0,
-        acXmlDataDefDtd = 1,
-        acXmlDataDefSchema = 2
     }
 
     /// <summary>The server's cache of batch statistics (passed through, no members called).</summary>
