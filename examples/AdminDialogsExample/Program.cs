@@ -146,10 +146,9 @@ namespace AdminDialogsExample
                     f.DialogResult = DialogResult.Cancel;
                 return;
             }
-            foreach (Form oForm in Application.OpenForms.Cast<Form>().ToList())
+            List<Form> oForms = Application.OpenForms.Cast<Form>().Where(f => f.Visible).ToList();
+            foreach (Form oForm in oForms)      // a message box first: it may be over the dialog
             {
-                if (!oForm.Visible)
-                    continue;
                 if (oForm.GetType().Name == "MessageBoxForm")
                 {
                     FieldInfo oText = oForm.GetType().GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance);
@@ -157,6 +156,9 @@ namespace AdminDialogsExample
                     oForm.DialogResult = DialogResult.OK;
                     return;
                 }
+            }
+            foreach (Form oForm in oForms)
+            {
                 if (oForm is BatchExportForm || oForm is BatchImportForm)
                 {
                     int nSeen;

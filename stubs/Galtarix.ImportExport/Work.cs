@@ -204,6 +204,12 @@ namespace Galtarix.AscentCapture.ImportExport
         {
             string strFolder = ImportFolder;
             m_oNewBatchDefIDs = null;
+            // the profiles first: the batch class assignments name users that the import may bring
+            bool bChanged = false;
+            if (ImportExportKCNSProfile)
+                bChanged |= Merge(Path.Combine(strFolder, cm_strSitesFile), "SiteProfiles", KCNSTransferMode == TransferModes.Replace);
+            if (ImportExportUserProfile)
+                bChanged |= Merge(Path.Combine(strFolder, cm_strUsersFile), "Users", false);
             if (ImportExportBatchClassData && m_oItems.Count > 0)
             {
                 DbXmlConverter oConv = Converter();
@@ -233,11 +239,6 @@ namespace Galtarix.AscentCapture.ImportExport
                     oConv.ImportBatchDefRights(oDb, m_oNewBatchDefIDs, strRights);
                 m_oDatabase = oDb;
             }
-            bool bChanged = false;
-            if (ImportExportKCNSProfile)
-                bChanged |= Merge(Path.Combine(strFolder, cm_strSitesFile), "SiteProfiles", KCNSTransferMode == TransferModes.Replace);
-            if (ImportExportUserProfile)
-                bChanged |= Merge(Path.Combine(strFolder, cm_strUsersFile), "Users", false);
             if (bChanged)
                 m_oDatabase.Save();
         }

@@ -28,7 +28,7 @@ namespace AdminDialogs.Tests
 </Setup><Batches/></CaptureData>";
 
         private const string Other = @"<CaptureData NextId='10'><Setup>
-<Users><User Id='1' Name='admin' Admin='true'/><User Id='2' Name='scan1' Admin='false'/></Users>
+<Users><User Id='1' Name='admin' Admin='true'/></Users>
 <SiteProfiles><SiteProfile Id='3' Name='Branch North' Server='old.example'/></SiteProfiles>
 </Setup><Batches/></CaptureData>";
 
@@ -98,7 +98,7 @@ namespace AdminDialogs.Tests
         }
 
         [Fact]
-        public void Import_IntoAnotherDataFile_AddsThemWithAssignments_ThenWarnsOfTheLicence()
+        public void Import_IntoAnotherDataFile_AddsThemWithAssignmentsToTheUsersItBrings_ThenWarnsOfTheLicence()
         {
             using (DataFile oData = new DataFile(Source))
             {
@@ -106,7 +106,11 @@ namespace AdminDialogs.Tests
                 int[] nIDs;
                 Export(oData, true, out strNames, out nIDs, "Invoices", "Mail Room");
                 oData.Use(Other, "Other.xml");
-                Imported r = Import(oData.Cab, f => Driver.Find<CheckBox>(f, "chkImportBCAssignment").Checked = true, "Invoices", "Mail Room");
+                Imported r = Import(oData.Cab, f =>
+                {
+                    Driver.Find<CheckBox>(f, "chkImportBCAssignment").Checked = true;
+                    Driver.Find<CheckBox>(f, "chkImportUserProfiles").Checked = true;
+                }, "Invoices", "Mail Room");
                 Assert.Equal((int)DialogResult.OK, r.RC);
                 Assert.Equal(2, r.Count);
                 Assert.True(r.Updated);
