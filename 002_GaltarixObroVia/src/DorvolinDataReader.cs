@@ -64,8 +64,7 @@ namespace Galtarix.ObroVia
 			if (oType == typeof(long)) return ObroViaDataTypeEnum.ObroViaInt8;
 			if (oType == typeof(DateTime)) return ObroViaDataTypeEnum.ObroViaTimestampDateTime;
 			if (oType == typeof(float)) return ObroViaDataTypeEnum.ObroViaReal4;
-			if (oType == typeof(double)) return ObroViaDataTypeEnum.ObroViaReal8;
-			if (oType == typeof(decimal)) return ObroViaDataTypeEnum.OBROVIA_NUMERIC;
+			if (oType == typeof(double) || oType == typeof(decimal)) return ObroViaDataTypeEnum.ObroViaReal8;
 			if (oType == typeof(Guid)) return ObroViaDataTypeEnum.OBROVIA_GUID;
 			return ObroViaDataTypeEnum.ObroViaWChar;
 		}

@@ -1,7 +1,9 @@
 using System;
 using System.Collections.Generic;
 using System.Data;
+using System.Globalization;
 using System.IO;
+using System.Threading;
 using Galtarix.IObroVia;
 using Galtarix.ObroVia;
 using ObroViaExample;
@@ -84,6 +86,32 @@ namespace ObroVia.Tests
 			Assert.Equal(new[] { "1|O'Brien|2024-03-05 14:30:00|NULL" }, Rows(oTarget, "SELECT * FROM Batch"));
 			Assert.Equal(new[] { "10|1|It's A|2024-03-05 14:31:00", "11|1|B|NULL" },
 				Rows(oTarget, "SELECT * FROM Document ORDER BY DocID"));
+		}
+
+		[Fact]
+		public void DecimalColumn_GoesOutAndComesBackAsNumberUnderAnotherCulture()
+		{
+			const string strTables = "CREATE TABLE Item (ItemID INTEGER PRIMARY KEY, Cost DECIMAL(10,2));";
+			SqliteDorvolinConnection oSource = Database("source.db", strTables);
+			oSource.Execute("INSERT INTO Item VALUES (@p0, @p1)", 1, 12.5m);
+			SqliteDorvolinConnection oTarget = Database("target.db", strTables);
+			DorvolinExportTables oTables = new DorvolinExportTables();
+			oTables.AddTable("Item", "ItemID, Cost");
+			string strXml = Path.Combine(m_strFolder, "items.xml");
+
+			CultureInfo oCulture = Thread.CurrentThread.CurrentCulture;
+			Thread.CurrentThread.CurrentCulture = new CultureInfo("de-DE");
+			try
+			{
+				oSource.ExportXml(strXml, "Items", oTables, new DorvolinColumnValues());
+				oTarget.ImportXml(strXml, false, null, null);
+			}
+			finally
+			{
+				Thread.CurrentThread.CurrentCulture = oCulture;
+			}
+
+			Assert.Equal(new[] { "1|real" }, Rows(oTarget, "SELECT ItemID, typeof(Cost) FROM Item WHERE Cost = 12.5"));
 		}
 
 		[Fact]
