@@ -1,5 +1,4 @@
 using System;
-using System.Collections.Generic;
 using System.Data;
 using System.Data.SqlClient;
 using Galtarix.IObroVia;
@@ -33,73 +32,9 @@ namespace Galtarix.ObroVia.Dbms.MsSql
 			get { return (SqlConnection)m_oConnection; }
 		}
 
-		public override void Init(string strDbPath, bool bExclusive, bool bReadOnly, string strPwd)
-		{
-			try
-			{
-				SqlConnectionStringBuilder oBuilder = new SqlConnectionStringBuilder(m_strConnectionString);
-				oBuilder.InitialCatalog = strDbPath;
-				if (!string.IsNullOrEmpty(strPwd))
-					oBuilder.Password = strPwd;
-				if (bReadOnly)
-					oBuilder.ApplicationIntent = ApplicationIntent.ReadOnly;
-				SetConnectionString(oBuilder.ConnectionString);
-			}
-			catch (Exception oEx)
-			{
-				MsSqlException.Raise(ObroViaErrorEnum.E_SQLSERVER_INIT_FAILED, oEx);
-			}
-		}
-
 		public override string Name
 		{
 			get { return SqlConnection.Database; }
-		}
-
-		public override DorvolinVersionEnum Version
-		{
-			get
-			{
-				bool bOpened = !IsOpen();
-				if (bOpened)
-					Open();
-				try
-				{
-					int nMajor = int.Parse(SqlConnection.ServerVersion.Split('.')[0]);
-					if (nMajor <= 8)
-						return DorvolinVersionEnum.DORVOLIN_VERSION_SqlServer2000;
-					return nMajor == 9 ? DorvolinVersionEnum.DORVOLIN_VERSION_SqlServer2005
-						: DorvolinVersionEnum.DORVOLIN_VERSION_SqlServer2008;
-				}
-				finally
-				{
-					if (bOpened)
-						Close();
-				}
-			}
-		}
-
-		public override DorvolinEditionEnum Edition
-		{
-			get
-			{
-				// Engine edition 4 is Express (MSDE's successor)
-				IDorvolinDataReader oReader = GetDataReader("SELECT CONVERT(int, SERVERPROPERTY('EngineEdition'))");
-				try
-				{
-					return !oReader.IsEOF() && Convert.ToInt32(oReader.GetFieldValue(0)) == 4
-						? DorvolinEditionEnum.DORVOLIN_EDITION_Express : DorvolinEditionEnum.DORVOLIN_EDITION_Standard;
-				}
-				finally
-				{
-					oReader.CloseReader();
-				}
-			}
-		}
-
-		public override DorvolinConnectionTypeEnum ConnectionType
-		{
-			get { return DorvolinConnectionTypeEnum.DORVOLIN_CONNECTION_MsSql; }
 		}
 
 		public override string ConnectionString
@@ -270,15 +205,6 @@ namespace Galtarix.ObroVia.Dbms.MsSql
 			return null != m_oTransaction;
 		}
 
-		public override void SetConnection(object oConnection)
-		{
-			SqlConnection oSqlConnection = oConnection as SqlConnection;
-			if (null == oSqlConnection)
-				MsSqlException.Raise(ObroViaErrorEnum.E_NOT_IMPLEMENTED);
-			m_oConnection = oSqlConnection;
-			m_strConnectionString = oSqlConnection.ConnectionString;
-		}
-
 		public override int Execute(string strSQL, bool bWantReturn)
 		{
 			SqlCommand oCommand = NewCommand(strSQL, CommandType.Text);
@@ -289,21 +215,6 @@ namespace Galtarix.ObroVia.Dbms.MsSql
 			catch (Exception oEx)
 			{
 				MsSqlException.Raise(ObroViaErrorEnum.E_SQL_EXEC_FAILED, oEx, oCommand);
-				return 0;
-			}
-		}
-
-		public override int ExecuteStoredProc(string strName, IDorvolinParameterList oParameterList, bool bWantReturn,
-			bool bExplicitLocking)
-		{
-			SqlCommand oCommand = NewCommand(strName, CommandType.StoredProcedure, oParameterList);
-			try
-			{
-				return oCommand.ExecuteNonQuery();
-			}
-			catch (Exception oEx)
-			{
-				MsSqlException.Raise(ObroViaErrorEnum.E_STORED_PROC_EXEC_FAILED, oEx, oCommand);
 				return 0;
 			}
 		}
@@ -339,72 +250,9 @@ namespace Galtarix.ObroVia.Dbms.MsSql
 			return Reader(NewCommand(strSQL, CommandType.Text));
 		}
 
-		public override IDorvolinDataReader GetDataReaderFromStoredPro(string strName, IDorvolinParameterList oParameterList,
-			bool bExplicitLocking)
-		{
-			return Reader(NewCommand(strName, CommandType.StoredProcedure, oParameterList));
-		}
-
-		/// <summary>Rows of a table-valued function called with the parameters in their order.</summary>
-		public override IDorvolinDataReader GetDataReaderFromFunction(string strName, IDorvolinParameterList oParameterList)
-		{
-			List<string> oNames = new List<string>();
-			for (int i = 0; i < oParameterList.Count; i++)
-				oNames.Add(oParameterList[i].Name);
-			string strSQL = string.Format("SELECT * FROM {0}({1})", strName, string.Join(",", oNames.ToArray()));
-			return Reader(NewCommand(strSQL, CommandType.Text, oParameterList));
-		}
-
-		/// <summary>Consistency check (DBCC CHECKDB): the objects it finds at fault.</summary>
-		public override string[] Check()
-		{
-			List<string> oFaults = new List<string>();
-			IDorvolinDataReader oReader = GetDataReader("DBCC CHECKDB WITH TABLERESULTS, NO_INFOMSGS");
-			while (!oReader.IsEOF())
-			{
-				oFaults.Add(oReader.GetFieldValue("ObjectName") + ": " + oReader.GetFieldValue("MessageText"));
-				oReader.MoveNextRow();
-			}
-			oReader.CloseReader();
-			return oFaults.ToArray();
-		}
-
-		public override void Repair()
-		{
-			string strDatabase = Quote(SqlConnection.Database);
-			Execute("ALTER DATABASE " + strDatabase + " SET SINGLE_USER WITH ROLLBACK IMMEDIATE", false);
-			try
-			{
-				Execute("DBCC CHECKDB (" + strDatabase + ", REPAIR_REBUILD)", false);
-			}
-			finally
-			{
-				Execute("ALTER DATABASE " + strDatabase + " SET MULTI_USER", false);
-			}
-		}
-
-		public override void Compact()
-		{
-			Execute("DBCC SHRINKDATABASE (" + Quote(SqlConnection.Database) + ")", false);
-		}
-
 		public override string[] GetSchema()
 		{
 			return new SchemaGetter(this).GetSchema();
-		}
-
-		/// <summary>Drop this connection's database, from master; the connection must be closed.</summary>
-		public override void DeleteDatabase()
-		{
-			SqlConnectionStringBuilder oBuilder = new SqlConnectionStringBuilder(m_strConnectionString);
-			string strDatabase = oBuilder.InitialCatalog;
-			oBuilder.InitialCatalog = "master";
-			using (Connection oMaster = new Connection(oBuilder.ConnectionString, m_nCommandTimeout))
-			{
-				oMaster.Open();
-				oMaster.Execute("DROP DATABASE " + Quote(strDatabase), false);
-				oMaster.Close();
-			}
 		}
 
 		private void SetConnectionString(string strConnectionString)
@@ -433,22 +281,6 @@ namespace Galtarix.ObroVia.Dbms.MsSql
 			oCommand.CommandType = eType;
 			oCommand.CommandTimeout = m_nCommandTimeout;
 			return oCommand;
-		}
-
-		private SqlCommand NewCommand(string strText, CommandType eType, IDorvolinParameterList oParameterList)
-		{
-			SqlCommand oCommand = NewCommand(strText, eType);
-			for (int i = 0; i < oParameterList.Count; i++)
-			{
-				IDorvolinParameter oParameter = oParameterList[i];
-				oCommand.Parameters.AddWithValue(oParameter.Name, SqlFormatter.FormatParameter(oParameter));
-			}
-			return oCommand;
-		}
-
-		private static string Quote(string strName)
-		{
-			return "[" + strName.Replace("]", "]]") + "]";
 		}
 	}
 }

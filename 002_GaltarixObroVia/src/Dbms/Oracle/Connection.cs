@@ -14,15 +14,6 @@ namespace Galtarix.ObroVia.Dbms.Oracle
 		private readonly int m_nCommandTimeout;
 		private DbTransaction m_oTransaction;
 
-		internal Connection() : this(new ConnectionStringGenerator().ConnectionString, 30)
-		{
-		}
-
-		internal Connection(IDorvolinConfig oConfig)
-			: this(new ConnectionStringGenerator(oConfig).ConnectionString, oConfig.CommandTimeout)
-		{
-		}
-
 		internal Connection(string strConnectionString, int nCommandTimeout)
 		{
 			m_nCommandTimeout = nCommandTimeout;
@@ -33,37 +24,9 @@ namespace Galtarix.ObroVia.Dbms.Oracle
 			m_oConnection = oProvider.CreateConnection(strConnectionString);
 		}
 
-		/// <summary>Point the connection at a service (strDbPath) and, where given, a password.</summary>
-		public override void Init(string strDbPath, bool bExclusive, bool bReadOnly, string strPwd)
-		{
-			try
-			{
-				DbConnectionStringBuilder oBuilder = new DbConnectionStringBuilder();
-				oBuilder.ConnectionString = m_oConnection.ConnectionString;
-				oBuilder["Data Source"] = strDbPath;
-				if (!string.IsNullOrEmpty(strPwd))
-					oBuilder["Password"] = strPwd;
-				m_oConnection.ConnectionString = oBuilder.ConnectionString;
-			}
-			catch (Exception oEx)
-			{
-				OracleException.Raise(ObroViaErrorEnum.E_SQLSERVER_INIT_FAILED, oEx);
-			}
-		}
-
 		public override string Name
 		{
 			get { return m_oConnection.DataSource; }
-		}
-
-		public override DorvolinVersionEnum Version
-		{
-			get { return DorvolinVersionEnum.DORVOLIN_VERSION_Oracle; }
-		}
-
-		public override DorvolinConnectionTypeEnum ConnectionType
-		{
-			get { return DorvolinConnectionTypeEnum.DORVOLIN_CONNECTION_Oracle; }
 		}
 
 		public override string ConnectionString
@@ -161,7 +124,7 @@ namespace Galtarix.ObroVia.Dbms.Oracle
 
 		public override int Execute(string strSQL, bool bWantReturn)
 		{
-			DbCommand oCommand = NewCommand(strSQL, CommandType.Text, null);
+			DbCommand oCommand = NewCommand(strSQL, CommandType.Text);
 			try
 			{
 				return oCommand.ExecuteNonQuery();
@@ -173,30 +136,9 @@ namespace Galtarix.ObroVia.Dbms.Oracle
 			}
 		}
 
-		public override int ExecuteStoredProc(string strName, IDorvolinParameterList oParameterList, bool bWantReturn,
-			bool bExplicitLocking)
-		{
-			DbCommand oCommand = NewCommand(strName, CommandType.StoredProcedure, oParameterList);
-			try
-			{
-				return oCommand.ExecuteNonQuery();
-			}
-			catch (Exception oEx)
-			{
-				OracleException.Raise(ObroViaErrorEnum.E_STORED_PROC_EXEC_FAILED, oEx, this, oCommand);
-				return 0;
-			}
-		}
-
 		public override IDorvolinDataReader GetDataReader(string strSQL)
 		{
-			return Reader(NewCommand(strSQL, CommandType.Text, null));
-		}
-
-		public override IDorvolinDataReader GetDataReaderFromStoredPro(string strName, IDorvolinParameterList oParameterList,
-			bool bExplicitLocking)
-		{
-			return Reader(NewCommand(strName, CommandType.StoredProcedure, oParameterList));
+			return Reader(NewCommand(strSQL, CommandType.Text));
 		}
 
 		public override string[] GetSchema()
@@ -217,20 +159,13 @@ namespace Galtarix.ObroVia.Dbms.Oracle
 			}
 		}
 
-		private DbCommand NewCommand(string strText, CommandType eType, IDorvolinParameterList oParameterList)
+		private DbCommand NewCommand(string strText, CommandType eType)
 		{
 			DbCommand oCommand = m_oConnection.CreateCommand();
 			oCommand.CommandText = strText;
 			oCommand.CommandType = eType;
 			oCommand.CommandTimeout = m_nCommandTimeout;
 			oCommand.Transaction = m_oTransaction;
-			for (int i = 0; null != oParameterList && i < oParameterList.Count; i++)
-			{
-				DbParameter oParameter = oCommand.CreateParameter();
-				oParameter.ParameterName = oParameterList[i].Name;
-				oParameter.Value = SqlFormatter.FormatParameter(oParameterList[i]);
-				oCommand.Parameters.Add(oParameter);
-			}
 			return oCommand;
 		}
 	}
