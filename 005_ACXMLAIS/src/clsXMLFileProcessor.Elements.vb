@@ -9,6 +9,16 @@ Partial Public Class clsXMLFileProcessor
     ''' </summary>
     Public Property Command As String = Interaction.Command()
 
+    ''' <summary>
+    ''' False when the command line made no login: /install, /uninstall, /modify and /stop belong to
+    ''' the service and process no files.
+    ''' </summary>
+    Public ReadOnly Property LoginMade As Boolean
+        Get
+            Return m_oImportLogin IsNot Nothing
+        End Get
+    End Property
+
     ''' <summary>True when the command line asks for polling.</summary>
     Public ReadOnly Property Polling As Boolean
         Get
@@ -103,10 +113,13 @@ Partial Public Class clsXMLFileProcessor
             Dim strXmlFolder As String = IO.Path.GetDirectoryName(IO.Path.GetFullPath(m_strXMLFileName))
             m_oFileCache.ExtractFilesFromBatch(strXmlFolder, oBatchElement)
             m_oFileCache.CacheLoosePages(m_oBatch)
+            ' In single-document processing the cache maps no pages back to files: the loose pages it
+            ' imported stay as they are, and only when it imported none are they taken file by file.
+            Dim bLoosePagesImported As Boolean = m_oBatch.SingleDocProcessing And m_oBatch.LoosePageCount > 0
             ' In the order of the cache: documents of the batch, then of its folders, then loose pages.
             DocumentsProcess(oBatchElement.Documents)
             FoldersProcess(oBatchElement.Folders)
-            PagesProcess(oBatchElement.Pages, False)
+            If Not bLoosePagesImported Then PagesProcess(oBatchElement.Pages, False)
 
             Dim lPages As Integer = m_oBatch.LoosePageCount
             For Each oDocument As Document In m_oBatch.Documents
@@ -148,7 +161,8 @@ Partial Public Class clsXMLFileProcessor
 
     ''' <summary>
     ''' A folder of the folder class it names (or the batch class's only one), with its index fields,
-    ''' its documents and its subfolders, in that order.
+    ''' then its documents and its subfolders in the order they stand in the XML, which is the order
+    ''' in which the file cache hands out their images.
     ''' </summary>
     Private Function FolderProcess(ByVal oFolderElement As clsFolderElement) As Folder
         Dim oFolderClass As FolderClass = m_oDefaultFolderClass
@@ -164,10 +178,13 @@ Partial Public Class clsXMLFileProcessor
 
         Dim oFolder As Folder = m_oBatch.CreateFolder(oFolderClass)
         FolderIndexFieldsProcess(oFolderElement.IndexFields, oFolder)
+        Dim bFoldersFirst As Boolean = oFolderElement.DataElement.FindChildElementsByName("Documents/preceding-sibling::Folders").Count > 0
+        Dim oSubFolders As List(Of Folder) = If(bFoldersFirst, FoldersProcess(oFolderElement.Folders), Nothing)
         For Each oDocument As Document In DocumentsProcess(oFolderElement.Documents)
             oFolder.AddDocument(oDocument)
         Next
-        For Each oSubFolder As Folder In FoldersProcess(oFolderElement.Folders)
+        If Not bFoldersFirst Then oSubFolders = FoldersProcess(oFolderElement.Folders)
+        For Each oSubFolder As Folder In oSubFolders
             oFolder.AddFolder(oSubFolder)
         Next
         Return oFolder
@@ -208,13 +225,21 @@ Partial Public Class clsXMLFileProcessor
     ''' <summary>
     ''' The pages of the next file in the cache, with the original file name the element gives. An image
     ''' that is missing or of no known format is an error; when the batch is kept, the error page stands
-    ''' in for it.
+    ''' in for it. In single-document processing the capture application puts a document's imported
+    ''' pages into the document itself, and those are its pages.
     ''' </summary>
     Private Function PageProcess(ByVal oPageElement As clsPageElement, ByVal bDocumentPage As Boolean) As List(Of Page)
         Dim oPages As List(Of Page)
+        Dim lPageCount As Integer = If(bDocumentPage, m_oDocument.PageCount, 0)
         oPageElement.ResetErrorInfo()
         Try
             oPages = m_oFileCache.ProcessPagesFromNextFile(m_oBatch, bDocumentPage)
+            If bDocumentPage And m_oBatch.SingleDocProcessing Then
+                oPages = New List(Of Page)
+                For lPage As Integer = lPageCount + 1 To m_oDocument.PageCount
+                    oPages.Add(m_oDocument.Pages.Item(lPage))
+                Next
+            End If
         Catch ex As COMException
             Dim strFileName As String = m_oFileCache.CurrentProcessedFileName
             If IO.File.Exists(strFileName) Then

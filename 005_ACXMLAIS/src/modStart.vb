@@ -37,9 +37,11 @@ Public Module modStart
 
     ''' <summary>
     ''' Processes the files as the command line says: once, or while polling again and again, with a
-    ''' pause after a scan that asks for none, until a final message.
+    ''' pause after a scan that asks for none, until a final message. A command line that made no
+    ''' login processes nothing.
     ''' </summary>
     Public Sub Run(ByVal oProcessor As clsXMLFileProcessor)
+        If Not oProcessor.LoginMade Then Exit Sub
         Dim bFinal As Boolean = False
         Dim oFinal As clsXMLFileProcessor.DisplayFinalMessageEventHandler = Sub(strMsg As String) bFinal = True
         AddHandler oProcessor.DisplayFinalMessage, oFinal

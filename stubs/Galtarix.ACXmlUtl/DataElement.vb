@@ -55,8 +55,9 @@ Namespace Galtarix.ACXmlUtl
         End Function
 
         ''' <summary>
-        ''' The elements a path of names leads to, in document order: "Documents/Document" steps one
-        ''' level at a time, "//" steps any number of levels ("Folders//Documents/Document").
+        ''' The elements an XPath leads to, in document order: "Documents/Document" steps one level at
+        ''' a time, "//" steps any number of levels ("Folders//Documents/Document"), and axes such as
+        ''' "Documents/preceding-sibling::Folders" are taken as XPath takes them.
         ''' </summary>
         Public Function FindChildElementsByName(ByVal strPath As String) As List(Of DataElement)
             Dim oElements As New List(Of DataElement)

@@ -282,6 +282,7 @@ namespace Galtarix.AscentCaptureModule
         /// Imports image files, given as "name" or "a""b" (each name in quotes), as new loose pages: one
         /// page for each page of a TIFF, one for a JPEG, PNG, BMP or PDF file. Each page's ImportOrderNumber
         /// is the position of its file in the list. A missing file or an unknown format imports nothing.
+        /// With SingleDocProcessing the pages go into the batch's last document, where it has one.
         /// </summary>
         public Pages ImportFile(string strFileList)
         {
@@ -306,7 +307,8 @@ namespace Galtarix.AscentCaptureModule
             string strFolder = Path.Combine(AscentInfo.ServerPath, "Images", Element.GetAttribute("Id"));
             Directory.CreateDirectory(strFolder);
             List<Page> oPages = new List<Page>();
-            XmlElement oLoose = CaptureData.Child(Element, "Pages");
+            int nDocuments = DocumentCount;
+            XmlElement oInto = SingleDocProcessing && nDocuments > 0 ? CaptureData.Child(Documents[nDocuments].Element, "Pages") : CaptureData.Child(Element, "Pages");
             for (int i = 0; i < oFiles.Count; i++)
             {
                 string strId = NewId().ToString(CultureInfo.InvariantCulture);
@@ -319,7 +321,7 @@ namespace Galtarix.AscentCaptureModule
                     e.SetAttribute("ImportFile", oFiles[i]);
                     e.SetAttribute("File", strCopy);
                     e.SetAttribute("FilePage", nPage.ToString(CultureInfo.InvariantCulture));
-                    oLoose.AppendChild(e);
+                    oInto.AppendChild(e);
                     oPages.Add(new Page(e) { ImportOrderNumber = i + 1 });
                 }
             }

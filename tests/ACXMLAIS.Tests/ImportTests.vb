@@ -109,6 +109,45 @@ Public Class ImportTests
     End Sub
 
     <Fact>
+    Public Sub FolderListingItsFoldersFirstGetsTheImagesInThatOrder()
+        Using j As New Job
+            File.WriteAllBytes(j.P("in/four.tif"), Job.Tiff(4))
+            j.Write("in/f.xml", "Name=""F"" RelativeImageFilePath="".""", "<Folders><Folder><Folders><Folder><Documents><Document><Pages><Page ImportFileName=""four.tif""/></Pages></Document></Documents></Folder></Folders>" &
+                "<Documents><Document><Pages><Page ImportFileName=""img/page1.tif""/></Pages></Document></Documents></Folder></Folders>")
+            j.Run("/i:$/in/f.xml")
+            Dim b As XmlElement = j.Batch("F")
+            Dim strInner As String = Value(b, "Folders/Folder/Folder/@Id")
+            Assert.Equal(4, b.SelectNodes("Documents/Document[@Folder='" & strInner & "']/Pages/Page").Count)
+            Assert.EndsWith("page1.tif", Value(b, "Documents/Document[@Folder!='" & strInner & "']/Pages/Page/@ImportFile"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SingleDocumentProcessingImportsTheDocumentsWithTheirPages()
+        Using j As New Job
+            File.WriteAllBytes(j.P("in/two.tif"), Job.Tiff(2))
+            j.Write("in/s.xml", "Name=""S"" RelativeImageFilePath=""."" EnableSingleDocProcessing=""1""", "<Documents><Document><Pages><Page ImportFileName=""two.tif"" OriginalFileName=""s1.tif""/></Pages></Document>" &
+                "<Document><Pages><Page ImportFileName=""img/page1.tif""/></Pages></Document></Documents><Pages><Page ImportFileName=""img/page3.tif""/></Pages>")
+            j.Run("/i:$/in/s.xml")
+            Assert.Null(Value(j.Xml("in/s.xml"), "//@ErrorCode"))
+            Dim b As XmlElement = j.Batch("S")
+            Assert.Equal("s1.tif s1.tif", String.Join(" ", b.SelectNodes("Documents/Document[1]/Pages/Page/@OriginalFileName").Cast(Of XmlNode).Select(Function(n) n.Value)))
+            Assert.EndsWith("page1.tif", Value(b, "Documents/Document[2]/Pages/Page/@ImportFile"))
+            Assert.Equal(4, b.SelectNodes(".//Page").Count)
+            Assert.EndsWith("page3.tif", Value(b, "Pages/Page/@ImportFile"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub StopMakesNoLoginAndImportsNothing()
+        Using j As New Job
+            modStart.Run(j.Start("/stop /i:$/in/AutoImp.xml", False))
+            Assert.Null(j.Batch("March invoices"))
+            Assert.Null(Value(j.Xml("in/AutoImp.xml"), "//@Processed"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DelSuccessDeletesTheFileAndItsImages()
         Using j As New Job
             File.WriteAllBytes(j.P("in/two.tif"), Job.Tiff(2))

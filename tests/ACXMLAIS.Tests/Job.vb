@@ -29,15 +29,22 @@ Friend NotInheritable Class Job
         Return Path.Combine(Folder, strName)
     End Function
 
-    ''' <summary>Makes the processor and lets the licence check refuse it; the log goes to log.txt unless the command line says.</summary>
-    Public Function Start(ByVal strCommand As String) As clsXMLFileProcessor
+    ''' <summary>
+    ''' Makes the processor and lets the licence check refuse it (a command line that makes no login passes
+    ''' it); the log goes to log.txt unless the command line says.
+    ''' </summary>
+    Public Function Start(ByVal strCommand As String, Optional ByVal bLogin As Boolean = True) As clsXMLFileProcessor
         strCommand = strCommand.Replace("$", Folder)
         If Not strCommand.Contains("/l") Then strCommand &= " /l:" & P("log.txt")
         Processor = modStart.Begin(New Log(strCommand))
         AddHandler Processor.DisplayMessage, Sub(s As String, ByRef c As Boolean) Messages.Add(s)
         AddHandler Processor.DisplayFinalMessage, Sub(s As String) Messages.Add(s)
         Processor.Command = strCommand
-        Assert.Throws(Of NoHardwareKeyException)(Sub() Processor.PreProcessCommandLine())
+        If bLogin Then
+            Assert.Throws(Of NoHardwareKeyException)(Sub() Processor.PreProcessCommandLine())
+        Else
+            Processor.PreProcessCommandLine()
+        End If
         Return Processor
     End Function
 
