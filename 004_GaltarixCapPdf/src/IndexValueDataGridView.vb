@@ -37,4 +37,25 @@ Public Class IndexValueDataGridView
             End If
         Next
     End Sub
+
+    ''' <summary>
+    ''' Mono raises Enter again when the focus goes from the grid to its editing control (a click on the drop-down
+    ''' arrow of the cell being edited); the focus was in the grid already, so it is not raised then.
+    ''' </summary>
+    Protected Overrides Sub OnEnter(ByVal e As EventArgs)
+        If Not ContainsFocus Then MyBase.OnEnter(e)
+    End Sub
+
+    ''' <summary>
+    ''' Mono's grid, while it has the focus, sends each key on to the editing control and then acts on it in its own
+    ''' KeyDown; a key that the editing control does not want (Up, Down) would move the current cell here as well.
+    ''' Such a key is left to the KeyDown, and the editing control does not take it: one key, one move.
+    ''' </summary>
+    Protected Overrides Function ProcessKeyPreview(ByRef m As Message) As Boolean
+        Const WM_KEYDOWN As Integer = &H100
+        Dim ctl As IDataGridViewEditingControl = TryCast(EditingControl, IDataGridViewEditingControl)
+        If Focused AndAlso ctl IsNot Nothing AndAlso m.Msg = WM_KEYDOWN AndAlso _
+            Not ctl.EditingControlWantsInputKey(CType(m.WParam.ToInt32(), Keys) Or ModifierKeys, False) Then Return True
+        Return MyBase.ProcessKeyPreview(m)
+    End Function
 End Class

@@ -161,14 +161,12 @@ namespace Galtarix.ReleaseLib
             get { return Path.Combine(AscentInfo.ServerPath, "Help", "Capture.chm"); }
         }
 
-        /// <summary>The topic that Show opened last (0: none).</summary>
-        public static int ShownTopic { get; private set; }
-
-        /// <summary>Opens the help topic of that id (Mono runs MONO_HELP_VIEWER, chmsee by default).</summary>
+        /// <summary>Opens the help topic of that id. Mono leaves ShowHelp with a HelpNavigator empty; ShowHelp with the
+        /// file and a topic starts the viewer named by MONO_HELP_VIEWER (chmsee by default) on "file::/topic", or says
+        /// that the help viewer could not load.</summary>
         public static void Show(int nTopicID)
         {
-            ShownTopic = nTopicID;
-            System.Windows.Forms.Help.ShowHelp(null, HelpFile, System.Windows.Forms.HelpNavigator.TopicId, nTopicID.ToString());
+            System.Windows.Forms.Help.ShowHelp(null, HelpFile, nTopicID.ToString());
         }
     }
 }

@@ -53,6 +53,14 @@ Public Class SetupFormTests
         Return frm
     End Function
 
+    ''' <summary>A key pressed in that control as the window system sends it: WM_KEYDOWN, and WM_CHAR for a letter.</summary>
+    Private Shared Sub Press(ByVal ctl As Control, ByVal key As Keys)
+        For Each nMsg As Integer In If(key >= Keys.A AndAlso key <= Keys.Z, {&H100, &H102}, {&H100})
+            Dim m As Message = Message.Create(ctl.Handle, nMsg, New IntPtr(key), IntPtr.Zero)
+            ctl.WindowTarget.OnMessage(m)
+        Next
+    End Sub
+
     Private Function NewForm() As frmAdobeAcrobatSetup
         Dim setupData As New ReleaseSetupData(m_strSetup)
         Return New frmAdobeAcrobatSetup(setupData)
@@ -152,13 +160,13 @@ Public Class SetupFormTests
             Ctl(Of ComboBox)(frm, "cmbLanguage").Text = "French"
             Ctl(Of NumericUpDown)(frm, "confidenceThresholdUpDown").Value = 60
             Ctl(Of CheckBox)(frm, "chkNumericOnly").Checked = True
-            ' Choose the Title's source in its index-value cell (the grid edits on entering it).
+            ' Choose Subject's source as the user does: the grid is entered at the Title row and edits there; one
+            ' Down moves to Subject, whose list takes the focus (a click on its arrow gives it) and a letter.
             Dim grid As DataGridView = Ctl(Of DataGridView)(frm, "docInfoDataGridView")
             grid.Focus()
-            grid.CurrentCell = grid.Rows(0).Cells(1)
-            Assert.True(grid.IsCurrentCellInEditMode)
-            Dim cmb As ComboBox = CType(grid.EditingControl, ComboBox)
-            cmb.SelectedIndex = cmb.FindStringExact("Vendor")
+            Press(grid, Keys.Down)
+            grid.EditingControl.Focus()
+            Press(grid.EditingControl, Keys.V)
             Assert.True(grid.EndEdit())
             Dim setupData As New ReleaseSetupData(m_strSetup)
             frm.Apply(setupData, True)
@@ -166,14 +174,15 @@ Public Class SetupFormTests
         End Using
         Dim stored As New ReleaseSetupData(m_strSetup)
         Assert.Equal("French", stored.CustomProperties("PDF Language"))
-        Dim oLink As Galtarix.ReleaseLib.Link = stored.Links.Find("PDF Title Header Link")
+        Assert.Null(stored.Links.Find("PDF Title Header Link"))
+        Dim oLink As Galtarix.ReleaseLib.Link = stored.Links.Find("PDF Subject Header Link")
         Assert.Equal("Vendor", oLink.Source)
         Assert.Equal(LinkSourceType.IndexField, oLink.SourceType)
         Using frm As frmAdobeAcrobatSetup = NewForm()
             Assert.Equal("French", Ctl(Of ComboBox)(frm, "cmbLanguage").Text)
             Assert.Equal(60D, Ctl(Of NumericUpDown)(frm, "confidenceThresholdUpDown").Value)
             Assert.True(Ctl(Of CheckBox)(frm, "chkNumericOnly").Checked)
-            Assert.Equal("Vendor", Ctl(Of DataGridView)(frm, "docInfoDataGridView").Rows(0).Cells(1).FormattedValue)
+            Assert.Equal("Vendor", Ctl(Of DataGridView)(frm, "docInfoDataGridView").Rows(1).Cells(1).FormattedValue)
         End Using
     End Sub
 
@@ -228,11 +237,21 @@ Public Class SetupFormTests
         End Function
     End Class
 
-    <Fact> Public Sub HelpShowsTheTopic()
+    <Fact> Public Sub HelpStartsTheViewerOnTheTopic()
         Environment.SetEnvironmentVariable("GALTARIX_SERVER_PATH", Path.Combine(m_strDir, "Server"))
+        ' The help viewer that Mono starts writes down what it was started on.
+        Dim strViewer As String = Path.Combine(m_strDir, "viewer.sh")
+        Dim strLog As String = Path.Combine(m_strDir, "viewer.log")
+        File.WriteAllText(strViewer, "#!/bin/sh" & vbLf & "echo ""$@"" > '" & strLog & "'" & vbLf)
+        Diagnostics.Process.Start("chmod", "+x " & strViewer).WaitForExit()
+        Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", strViewer)
         Using frm As New F1Form(New ReleaseSetupData(m_strSetup))
             Assert.True(frm.PressF1())
-            Assert.Equal(156179, Help.ShownTopic)
         End Using
+        For i As Integer = 1 To 50
+            If File.Exists(strLog) AndAlso File.ReadAllText(strLog).Length > 0 Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Equal(Path.Combine(m_strDir, "Server", "Help", "Capture.chm") & "::/156179", File.ReadAllText(strLog).Trim())
     End Sub
 End Class
