@@ -20,11 +20,12 @@ namespace Galtarix.AscentCapture.UserInterface
         /// <summary>The topic that ShowHelpTopic opened last (0: none).</summary>
         public int ShownHelpTopic { get; private set; }
 
-        /// <summary>Opens the help topic of that id.</summary>
+        /// <summary>Opens the help topic of that id: Mono starts MONO_HELP_VIEWER on "file::/topic" (ShowHelp with a
+        /// HelpNavigator does nothing there), or says that the help viewer could not load.</summary>
         public void ShowHelpTopic(int nTopicID)
         {
             ShownHelpTopic = nTopicID;
-            Help.ShowHelp(this, HelpFile, HelpNavigator.TopicId, nTopicID.ToString());
+            Help.ShowHelp(this, HelpFile, nTopicID.ToString());
         }
     }
 

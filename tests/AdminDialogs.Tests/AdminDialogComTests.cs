@@ -248,21 +248,27 @@ namespace AdminDialogs.Tests
         }
 
         [Fact]
-        public void Help_OnEachTabOfTheExportDialog_OpensThatTabsTopic()
+        public void Help_OnEachTabOfTheExportDialog_StartsTheViewerOnThatTabsTopic()
         {
             using (DataFile oData = new DataFile(Source))
             {
+                // The help viewer that Mono starts writes down what it was started on.
+                string strViewer = Path.Combine(oData.Folder, "viewer.sh"), strLog = Path.Combine(oData.Folder, "viewer.log");
+                File.WriteAllText(strViewer, "#!/bin/sh\necho \"$@\" >> '" + strLog + "'\n");
+                Process.Start("chmod", "+x " + strViewer).WaitForExit();
+                Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", strViewer);
                 BatchExportForm oForm = new BatchExportForm();
                 oForm.InitDialog(new AbsAdminSession());
                 TabControl oTabs = Driver.Find<TabControl>(oForm, "tabImport");
-                int[] nTopics = new int[oTabs.TabCount];
-                for (int i = 0; i < nTopics.Length; i++)
+                for (int i = 0; i < oTabs.TabCount; i++)
                 {
                     oTabs.SelectedIndex = i;
                     typeof(BatchExportForm).GetMethod("ShowHelp", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(oForm, null);
-                    nTopics[i] = oForm.ShownHelpTopic;
+                    for (int n = 0; n < 50 && (!File.Exists(strLog) || File.ReadAllLines(strLog).Length <= i); n++)
+                        System.Threading.Thread.Sleep(100);
                 }
-                Assert.Equal(new[] { 158471, 158472, 158476 }, nTopics);
+                string strFile = Path.Combine(oData.Folder, "Server", "Help", "Capture.chm");
+                Assert.Equal(new[] { 158471, 158472, 158476 }.Select(n => strFile + "::/" + n), File.ReadAllLines(strLog));
                 oForm.Dispose();
             }
         }
