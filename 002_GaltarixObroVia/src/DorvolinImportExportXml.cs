@@ -77,13 +77,15 @@ namespace Galtarix.ObroVia
 						if (!bInTransaction)
 							oImportConnection.RollbackTransaction();
 
-						if (IsDianaNodesError(oEx))
+						// Done once more only where this import's own transaction was rolled back
+						if (!bInTransaction && IsDianaNodesError(oEx))
 						{
 							bool bRetry = oImportConnection.TransactionCacheRetryEnabled;
 
 							try
 							{
 								oImportConnection.TransactionCacheRetryEnabled = false;
+								oImportConnection.BeginTransaction();
 					
 								// Delete any existing stuff if required
 								if (bOverwrite)
@@ -92,6 +94,14 @@ namespace Galtarix.ObroVia
 								// Insert into the target tables using
 								// sql insert statements constructed from the dataset
 								InsertDataSetRows(oImportConnection, oDataSet, oColumnValues, oTableConstraints);
+
+								oImportConnection.CommitTransaction();
+							}
+							catch
+							{
+								if (oImportConnection.IsInTransaction())
+									oImportConnection.RollbackTransaction();
+								throw;
 							}
 							finally
 							{
@@ -135,6 +145,11 @@ namespace Galtarix.ObroVia
 		private static void DeleteExistingRows(IDorvolinConnection oConnection, DataSet oDataSet,
 			IDorvolinColumnValues oColumnValues)
 		{
+			if (oColumnValues == null)
+			{
+				oColumnValues = new DorvolinColumnValues();
+			}
+
 			// Take each of the tables in the DataSet
 			foreach (DataTable oDataTable in oDataSet.Tables)
 			{

@@ -69,7 +69,7 @@ namespace Galtarix.ObroVia
 						"false".Equals(strSimpleValue) ||
 						"0".Equals(strSimpleValue)
 						);
-					strValue = m_oDorvolinSQLFormatHelper.BooleanFormat( bIsTrue );
+					strValue = (m_oDorvolinSQLFormatHelper ?? new DorvolinSqlFormatterHelper( )).BooleanFormat( bIsTrue );
 					break;
 			
 				case ObroViaDataTypeEnum.OBROVIA_PERMISSION:

@@ -216,18 +216,24 @@ namespace Galtarix.ObroVia
 
 				IDorvolinDataReader oReader = Connection.GetDataReader( strSQL );	
 
-				while( !oReader.IsEOF( ) )
+				try
 				{
-					int nFields = oReader.GetFieldCount( );
-					for( int i=0; i<nFields; ++i )
+					while( !oReader.IsEOF( ) )
 					{
-						oSchema.Add( oReader.GetFieldName( i ) + ": " + oReader.GetFieldValue( i ) );
-					}
-					oSchema.Add( "" );	
+						int nFields = oReader.GetFieldCount( );
+						for( int i=0; i<nFields; ++i )
+						{
+							oSchema.Add( oReader.GetFieldName( i ) + ": " + oReader.GetFieldValue( i ) );
+						}
+						oSchema.Add( "" );	
 
-					oReader.MoveNextRow();
+						oReader.MoveNextRow();
+					}
 				}
-				oReader.CloseReader();
+				finally
+				{
+					oReader.CloseReader();
+				}
 			}
 		}
 	

@@ -153,6 +153,47 @@ namespace ObroVia.Tests
 			Assert.Equal(new[] { "5|kept|NULL|NULL" }, Rows(oTarget, "SELECT * FROM Batch"));
 		}
 
+		/// <summary>A connection whose first insert fails with the collision error, and which notes
+		/// whether each statement runs in a transaction.</summary>
+		private class CollidingConnection : SqliteDorvolinConnection
+		{
+			public readonly List<bool> InTransaction = new List<bool>();
+			private bool m_bCollided;
+
+			public CollidingConnection(string strFile) : base(strFile)
+			{
+			}
+
+			public override int Execute(string strSQL, bool bWantReturn)
+			{
+				if (strSQL.StartsWith("INSERT") && !m_bCollided)
+				{
+					m_bCollided = true;
+					ObroViaException.Raise(ObroViaErrorEnum.OBROVIA_ERROR_DIANA_BARCODEUSERDLL_COLLISION);
+				}
+				InTransaction.Add(IsInTransaction());
+				return base.Execute(strSQL, bWantReturn);
+			}
+		}
+
+		[Fact]
+		public void ImportThatCollides_IsDoneOnceMoreInATransaction()
+		{
+			string strXml = ExportSample();
+			CollidingConnection oTarget = new CollidingConnection(Path.Combine(m_strFolder, "target.db"));
+			m_oConnections.Add(oTarget);
+			oTarget.Open();
+			oTarget.Execute(Program.Tables, false);
+			oTarget.InTransaction.Clear();
+
+			oTarget.ImportXml(strXml, false, null, null);
+
+			Assert.NotEmpty(oTarget.InTransaction);
+			Assert.DoesNotContain(false, oTarget.InTransaction);
+			Assert.False(oTarget.IsInTransaction());
+			Assert.Equal(new[] { "1|O'Brien|2024-03-05 14:30:00|NULL" }, Rows(oTarget, "SELECT * FROM Batch"));
+		}
+
 		/// <summary>A file whose tables have primary keys in the schema.</summary>
 		private string KeyedFile(DataTable oSingle, DataTable oComposite)
 		{

@@ -31,6 +31,11 @@ namespace ObroVia.Tests
 			DorvolinSQLFormatter oAccess = new DorvolinSQLFormatter(new Galtarix.ObroVia.Dbms.AdoAccess.FormatterHelper());
 			Assert.Equal("#2024-03-05 14:30:00#", oAccess.Format(dtWhen));
 			Assert.Equal("'O''Brien'", oAccess.Format("O'Brien"));
+
+			// No helper: the default literals
+			DorvolinSQLFormatter oDefault = new DorvolinSQLFormatter(null);
+			Assert.Equal("1", oDefault.Format(true));
+			Assert.Equal("N'O''Brien'", oDefault.Format("O'Brien"));
 		}
 
 		[Fact]

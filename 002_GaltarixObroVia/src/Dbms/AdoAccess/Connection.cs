@@ -12,6 +12,7 @@ namespace Galtarix.ObroVia.Dbms.AdoAccess
         const string cm_strProvider = "Provider=Microsoft.Jet.OLEDB.4.0;";
         const string cm_strDataSource = "Data Source=";
         const string cm_strExclusive = ";Mode=Share Deny Read|Share Deny Write";
+        const string cm_strReadOnly = ";Mode=Read";
         const string cm_strDisableResourcePooling = ";OLE DB SERVICES= -2";
 
         const string cm_strBeginTransaction    = "BEGIN TRANSACTION";
@@ -81,6 +82,11 @@ namespace Galtarix.ObroVia.Dbms.AdoAccess
                 if(bExclusive)
                 {
                     strConnectString += cm_strExclusive;
+                }
+
+                if(bReadOnly)
+                {
+                    strConnectString += bExclusive ? "|Read" : cm_strReadOnly;
                 }
 
                 if(m_strPassword.Length > 0)
@@ -215,7 +221,6 @@ namespace Galtarix.ObroVia.Dbms.AdoAccess
                 {
                     m_oConnection.Close();
                 }
-                m_oConnection.Dispose();
                 System.Data.OleDb.OleDbConnection.ReleaseObjectPool();
                 System.GC.Collect();
             }
@@ -340,6 +345,11 @@ namespace Galtarix.ObroVia.Dbms.AdoAccess
             {
                 ObroViaException.Raise( ObroViaErrorEnum.E_SQL_EXEC_FAILED, exc );
             }
+            finally
+            {
+                if(null != oCommand)
+                    oCommand.Dispose();
+            }
             return 0;
         }
         
@@ -379,6 +389,11 @@ namespace Galtarix.ObroVia.Dbms.AdoAccess
             catch(Exception exc)
             {
                 ObroViaException.Raise( ObroViaErrorEnum.E_STORED_PROC_EXEC_FAILED, exc );
+            }
+            finally
+            {
+                if(null != oCommand)
+                    oCommand.Dispose();
             }
             return 0;
         }

@@ -22,8 +22,14 @@ namespace Galtarix.ObroVia.Dbms.IbmDb2
                 if ( !bOpenedConn )
                 {
                     this.m_oConnection.Open();
-                    eDorvolinVersion = ReadVersion();
-                    this.m_oConnection.Close();
+                    try
+                    {
+                        eDorvolinVersion = ReadVersion();
+                    }
+                    finally
+                    {
+                        this.m_oConnection.Close();
+                    }
                 }
                 else
                 {

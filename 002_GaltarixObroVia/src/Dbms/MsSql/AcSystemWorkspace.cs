@@ -181,14 +181,19 @@ namespace Galtarix.ObroVia.Dbms.MsSql
 
 				string strMSDEOldPasswords = oConnection.OpenReTryOldPWDs();
 
-				// Update the password in the registry if we can open it
-				if (strMSDEOldPasswords != null)
+				try
 				{
-					oConnection.ChangePassword(oConfig.SqlUserID, strMSDEOldPasswords, DorvolinConfig.MsdePassword);
-					oConfig.SqlPassword = DorvolinConfig.MsdePassword;
+					// Update the password in the registry if we can open it
+					if (strMSDEOldPasswords != null)
+					{
+						oConnection.ChangePassword(oConfig.SqlUserID, strMSDEOldPasswords, DorvolinConfig.MsdePassword);
+						oConfig.SqlPassword = DorvolinConfig.MsdePassword;
+					}
 				}
-
-				oConnection.Close();
+				finally
+				{
+					oConnection.Close();
+				}
 			}
 		}
 
@@ -214,6 +219,7 @@ namespace Galtarix.ObroVia.Dbms.MsSql
 					// If can't find old database then ignore
 					if (oReader.IsEOF())
 					{
+						oReader.CloseReader();
 						return;
 					}
 					

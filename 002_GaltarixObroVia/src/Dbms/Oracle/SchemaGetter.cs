@@ -60,7 +60,7 @@ internal class SchemaGetter : Galtarix.ObroVia.SchemaGetter
 	{
 		get
 		{
-			return "SELECT 'USERS' table_catalog,SYS_CONTEXT('USERENV','CURRENT_USER') table_schema,ai.table_name,'USERS' index_catalog,ai.index_name,ai.index_type,SYS_CONTEXT('USERENV','CURRENT_USER') index_schema,DECODE(ai.index_type, 'NONUNIQUE','FALSE', 'See Constraints') primary_key,aic.column_name,DECODE(ai.index_type, 'NONUNIQUE','FALSE', 'TRUE') \"UNIQUE\",DECODE(ai.clustering_factor, 0,'FALSE', 'TRUE') clustered,100-ai.pct_free fill_factor,aic.column_position ordinal_position,aic.column_position \"NUMBER\" FROM user_indexes ai,user_ind_columns aic WHERE ai.index_name=aic.index_name ORDER BY ai.table_name, ai.index_name";
+			return "SELECT 'USERS' table_catalog,SYS_CONTEXT('USERENV','CURRENT_USER') table_schema,ai.table_name,'USERS' index_catalog,ai.index_name,ai.index_type,SYS_CONTEXT('USERENV','CURRENT_USER') index_schema,DECODE(ai.uniqueness, 'NONUNIQUE','FALSE', 'See Constraints') primary_key,aic.column_name,DECODE(ai.uniqueness, 'NONUNIQUE','FALSE', 'TRUE') \"UNIQUE\",DECODE(ai.clustering_factor, 0,'FALSE', 'TRUE') clustered,100-ai.pct_free fill_factor,aic.column_position ordinal_position,aic.column_position \"NUMBER\" FROM user_indexes ai,user_ind_columns aic WHERE ai.index_name=aic.index_name ORDER BY ai.table_name, ai.index_name";
 		}
 	}
 
