@@ -248,10 +248,9 @@ Public Class frmAdobeAcrobatSetup
             Me.Enabled = True
         End If
 
-        ' The comparison uses the displayed text, so it depends on the resource string for the
-        ' image-only entry. If "PDF Image Only" is not a workflow, the first workflow is selected
-        ' instead.
-        If Me.cmbPageContent.Text = "Image Only" Then
+        ' The image-only entry is known by its resource text, in any language. If "PDF Image Only"
+        ' is not a workflow, the first workflow is selected instead.
+        If Me.cmbPageContent.Text = My.Resources.strImageOnly Then
             FillComboText(cmbWorkflow, "PDF Image Only")
         End If
     End Sub

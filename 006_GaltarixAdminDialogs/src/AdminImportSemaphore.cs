@@ -48,6 +48,7 @@ namespace Galtarix.AdminDialogs
                     oBatchClassSemaphore.Seize(nBatchClassID);
                     SeizeBatchClassDocs(oBatchDef);
                     SeizeBatchClassFolders(oBatchDef);
+                    SeizeBatchClassFieldTypes();
                 }
             }
         }

@@ -59,7 +59,7 @@ namespace Galtarix.AdminDialogs
             catch (System.Runtime.InteropServices.COMException oEx)
             {
                 Utility.ShowExclamationBox(oEx.Message);
-                Utility.LogError(oEx.Source, (short)oEx.ErrorCode, oEx.Message);
+                Utility.LogError(oEx.Source, oEx.ErrorCode, oEx.Message);
                 DialogResult = DialogResult.Cancel;
             }
         }
@@ -283,13 +283,15 @@ namespace Galtarix.AdminDialogs
             catch (System.Runtime.InteropServices.COMException oEx)
             {
                 Utility.ShowExclamationBox(oEx.Message);
-                Utility.LogError(oEx.Source, (short)oEx.ErrorCode, oEx.Message);
+                Utility.LogError(oEx.Source, oEx.ErrorCode, oEx.Message);
+                UnlockBatchClassesAfterExport();
                 DialogResult = DialogResult.Abort;
             }
             catch (DorvolinException oEx)
             {
                 Utility.ShowExclamationBox(oEx.Message);
                 Utility.LogError(oEx.Source, (short)oEx.Error, oEx.Message);
+                UnlockBatchClassesAfterExport();
                 DialogResult = DialogResult.Abort;
             }
         }
@@ -304,18 +306,18 @@ namespace Galtarix.AdminDialogs
                 string sCabFile = txtSaveAs.Text;
                 frmMain transferDlg = new frmMain(m_work);
                 transferDlg.Transfer(sCabFile);
+                DialogResult = DialogResult.OK;
             }
             catch (System.Runtime.InteropServices.COMException oEx)
             {
                 Utility.ShowExclamationBox(oEx.Message);
-                Utility.LogError(oEx.Source, (short)oEx.ErrorCode, oEx.Message);
+                Utility.LogError(oEx.Source, oEx.ErrorCode, oEx.Message);
                 DialogResult = DialogResult.Cancel;
             }
             finally
             {
                 UnlockBatchClassesAfterExport();
             }
-            DialogResult = DialogResult.OK;
         }
 
         /// <summary>

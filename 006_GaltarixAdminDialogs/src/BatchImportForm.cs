@@ -357,7 +357,7 @@ namespace Galtarix.AdminDialogs
 			{
 				// cannot reasonably to proceed from here
 				Utility.ShowExclamationBox(exc.Message);
-				Utility.LogError(exc.Source, (short)exc.ErrorCode, exc.Message);
+				Utility.LogError(exc.Source, exc.ErrorCode, exc.Message);
 				DialogResult = DialogResult.Cancel;
 			}
 		}

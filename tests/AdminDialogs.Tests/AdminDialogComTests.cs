@@ -98,6 +98,63 @@ namespace AdminDialogs.Tests
         }
 
         [Fact]
+        public void Export_OfABatchClassDeletedMeanwhile_AbortsAndReleasesTheOthers()
+        {
+            using (DataFile oData = new DataFile(Source))
+            {
+                IAdminDialogCom oCom = (IAdminDialogCom)Microsoft.VisualBasic.Interaction.CreateObject("AdminDialogs.AdminDialogCom");
+                AbsAdminSession oSession = new AbsAdminSession();
+                string[] strNames;
+                int[] nIDs;
+                int nCount, nRC;
+                using (Driver oUser = new Driver(f =>
+                {
+                    Driver.Select(f, "Invoices", "Mail Room");
+                    XmlNode oDeleted = CaptureData.Setup(oSession.Data).SelectSingleNode("BatchClasses/BatchClass[@Name='Mail Room']");
+                    oDeleted.ParentNode.RemoveChild(oDeleted);
+                    Driver.Find<Button>(f, "buttonExport").PerformClick();
+                }))
+                {
+                    nRC = oCom.ShowBatchExportDialog(oSession, out nIDs, out strNames, out nCount);
+                    Assert.Single(oUser.Messages);
+                }
+                oCom.CloseExportDialog(true);
+                Assert.Equal((int)DialogResult.Abort, nRC);
+                Assert.False(File.Exists(ClassSemaphore.LockFile("BatchClass.20")));
+                Assert.False(File.Exists(ClassSemaphore.LockFile("DocumentClass.10")));
+            }
+        }
+
+        [Fact]
+        public void Export_WhoseTransferFails_EndsCancelled()
+        {
+            using (DataFile oData = new DataFile(Source))
+            {
+                IAdminDialogCom oCom = (IAdminDialogCom)Microsoft.VisualBasic.Interaction.CreateObject("AdminDialogs.AdminDialogCom");
+                BatchExportForm oForm = null;
+                string[] strNames;
+                int[] nIDs;
+                int nCount;
+                using (Driver oUser = new Driver(f =>
+                {
+                    oForm = (BatchExportForm)f;
+                    Driver.Select(f, "Invoices");
+                    // the .cab file's folder would be the data file
+                    Driver.Find<TextBox>(f, "txtSaveAs").Text = Path.Combine(oData.Folder, "CaptureData.xml", "export.cab");
+                    Driver.Find<Button>(f, "buttonExport").PerformClick();
+                }))
+                {
+                    Assert.Equal((int)DialogResult.OK, oCom.ShowBatchExportDialog(new AbsAdminSession(), out nIDs, out strNames, out nCount));
+                    oForm.TransferAndClose();   // as CloseExportDialog(false) does
+                    Assert.Single(oUser.Messages);
+                }
+                Assert.Equal(DialogResult.Cancel, oForm.DialogResult);
+                Assert.False(File.Exists(ClassSemaphore.LockFile("BatchClass.20")));
+                oCom.CloseExportDialog(true);
+            }
+        }
+
+        [Fact]
         public void Import_IntoAnotherDataFile_AddsThemWithAssignmentsToTheUsersItBrings_ThenWarnsOfTheLicence()
         {
             using (DataFile oData = new DataFile(Source))
