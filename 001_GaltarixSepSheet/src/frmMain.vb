@@ -6,7 +6,7 @@ Imports Microsoft.VisualBasic.Compatibility.VB6
 #End Region
 
 Friend Class frmMain
-#Region "Dlemetary Declarations"
+#Region "Declarations and Selection"
 	''' <summary>
 	''' Distinguishes a real print job from preview rendering.
 	''' </summary>
