@@ -96,7 +96,7 @@ Friend Class frmMain
         Me.Refresh()
         ' Batch separators take their patch list from the session-wide code, not the class.
         ' LoadDocClasses skips PatchChoices for type 1.
-        If g_lSeparatorType = 1 Then
+        If g_lSeparatorType = absBatchSeparator Then
             BatchDefID = g_oclsAbsSession.BatchSepCode()
             PatchChoices(BatchDefID)
         End If
@@ -119,10 +119,9 @@ Friend Class frmMain
 
     Private Sub cboSeparator_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cboSeparator.SelectedIndexChanged
 		Dim TempBatchsepcode As Short
-        ' SelectedIndex 0 gives type 1 (batch) and 1 gives type 2 (document). Every "= 1" test in
-        ' this form means a batch separator.
+        ' SelectedIndex 0 gives type 1 (absBatchSeparator) and 1 gives type 2 (document).
         g_lSeparatorType = cboSeparator.SelectedIndex + 1
-		If g_lSeparatorType = 1 Then
+		If g_lSeparatorType = absBatchSeparator Then
             TempBatchsepcode = g_oclsAbsSession.BatchSepCode()
 			' Zero means no batch separator patch code exists. Everything but cboSeparator is
 			' cleared and disabled.
@@ -147,7 +146,7 @@ Friend Class frmMain
 		LoadBatchCombo()
 		'if nothing loaded into cboBatch tell user to publish a batch if not a batch separator run
 		If cboBatch.Items.Count = 0 Then
-			If g_lSeparatorType = 1 Then
+			If g_lSeparatorType = absBatchSeparator Then
                 MsgBox(My.Resources.strNoBatchSepPatch, vbInformation, Text)
             Else
                 MsgBox(My.Resources.strThereAreNoBatchClassesDefined, vbInformation, Text)
@@ -168,7 +167,7 @@ Friend Class frmMain
             ' raises cboBatch_SelectedIndexChanged. That handler fills cboPatch through
             ' PatchChoices. A Text of strNone means the batch separator code has no known patch
             ' bits.
-            If g_lSeparatorType = 1 Then
+            If g_lSeparatorType = absBatchSeparator Then
                 If cboPatch.Text <> My.Resources.strNone Then
                     portraitRadioButton.Enabled = True
                     landscapeRadioButton.Enabled = True
@@ -308,7 +307,7 @@ Friend Class frmMain
         Dim oUserFldDefColl As AbsUserFldDefColl
         Dim oIdxFldColl As AbsIndexFieldColl
 
-        If g_lSeparatorType = 1 Then
+        If g_lSeparatorType = absBatchSeparator Then
             oUserFldDefColl = oBatchDef.GetUserFldDefColl(2, 1)
             For Each oUserFldDef In oUserFldDefColl
                 If oUserFldDef.Required Then
@@ -346,7 +345,7 @@ Friend Class frmMain
             oBatchDef = oPublishedBatchDefs.GetPublishedBatchDef(strName)
             ' Document separators list only classes with a patch code recognizer. VB Or does not
             ' short-circuit, so GetPatchCodeTypes runs even for batch separators.
-            If (g_lSeparatorType = 1 Or GetPatchCodeTypes(oBatchDef, PatchTypes)) Then
+            If (g_lSeparatorType = absBatchSeparator Or GetPatchCodeTypes(oBatchDef, PatchTypes)) Then
                 If CheckValidBatch(oBatchDef) Then
                     ' cboBatch is Sorted, so items appear by display text, not in enumeration
                     ' order.
@@ -386,7 +385,7 @@ Friend Class frmMain
         '  compile the list for the Forms drop down
         cboForm.Items.Clear()
         ' Document separators take their patches from the class's recognizer settings.
-        If g_lSeparatorType <> 1 Then
+        If g_lSeparatorType <> absBatchSeparator Then
             If GetPatchCodeTypes(oBatchDef, PatchTypes) Then
                 PatchChoices(PatchTypes)
             End If
@@ -413,7 +412,7 @@ Friend Class frmMain
         End If
 
         cboForm.Items.Insert(0, New FormClassComboBoxItem(My.Resources.strNone))
-        If g_lSeparatorType = 1 Then
+        If g_lSeparatorType = absBatchSeparator Then
             fraForm.Enabled = False
             cboForm.Enabled = False
         Else
@@ -505,7 +504,7 @@ Friend Class frmMain
             mnuPrint.Enabled = False
             cboPatch.Items.Add(My.Resources.strNone)
             cboPatch.SelectedIndex = 0
-            If g_lSeparatorType = 1 Then
+            If g_lSeparatorType = absBatchSeparator Then
                 MsgBox(My.Resources.strNoBatchSepPatch, vbInformation, Me.Text)
             Else
                 MsgBox(My.Resources.strNoPatchCodesDefined, vbInformation, Me.Text)
