@@ -473,27 +473,27 @@ Friend Class frmMain
         ' PatchTypes = 5 lists strPatchT, then strPatch3. Bits not tested here are ignored.
         cboPatch.Items.Clear()
 
-        If (PatchTypes And 4) Then
+        If (PatchTypes And KIPATCHT) Then
             cboPatch.Items.Add(My.Resources.strPatchT)
         End If
 
-        If (PatchTypes And 8) Then
+        If (PatchTypes And KIPATCH1) Then
             cboPatch.Items.Add(My.Resources.strPatch1)
         End If
 
-        If (PatchTypes And 2) Then
+        If (PatchTypes And KIPATCH2) Then
             cboPatch.Items.Add(My.Resources.strPatch2)
         End If
 
-        If (PatchTypes And 1) Then
+        If (PatchTypes And KIPATCH3) Then
             cboPatch.Items.Add(My.Resources.strPatch3)
         End If
 
-        If (PatchTypes And 16) Then
+        If (PatchTypes And KIPATCH4) Then
             cboPatch.Items.Add(My.Resources.strPatch4)
         End If
 
-        If (PatchTypes And 32) Then
+        If (PatchTypes And KIPATCH6) Then
             cboPatch.Items.Add(My.Resources.strPatch6)
         End If
 
