@@ -608,8 +608,7 @@ Friend Class frmMain
                 Dim x As Single
                 Dim y As Single
 
-                sizeMessage = CType( _
-                    e.Graphics.MeasureString(My.Resources.strPreviewPageIsBlank, displayFont), SizeF)
+                sizeMessage = e.Graphics.MeasureString(My.Resources.strPreviewPageIsBlank, displayFont)
                 x = (e.PageBounds.Width - sizeMessage.Width) / 2
                 y = e.PageBounds.Height / 4
 
@@ -623,8 +622,7 @@ Friend Class frmMain
                 displayFont.Dispose()
                 displayFont = New Font(My.Resources.strFontName, 32)
 
-                sizeMessage = CType( _
-                    e.Graphics.MeasureString(My.Resources.strSpecifySeparatorSheetType, displayFont), SizeF)
+                sizeMessage = e.Graphics.MeasureString(My.Resources.strSpecifySeparatorSheetType, displayFont)
                 x = (e.PageBounds.Width - sizeMessage.Width) / 2
 
                 e.Graphics.DrawString(My.Resources.strSpecifySeparatorSheetType, displayFont, Brushes.Black, x, y)
