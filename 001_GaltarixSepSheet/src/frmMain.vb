@@ -75,7 +75,6 @@ Friend Class frmMain
 
     ' Function Prototypes
     Private Sub cboBatch_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cboBatch.SelectedIndexChanged
-        Dim BatchDefID As Short
         ' Setting SelectedIndex to -1 in TurnSepTypesOff or LoadBatchCombo raises this event.
         ' Exiting here avoids loading forms with no batch.
         If cboBatch.SelectedIndex = -1 Then
@@ -97,8 +96,7 @@ Friend Class frmMain
         ' Batch separators take their patch list from the session-wide code, not the class.
         ' LoadDocClasses skips PatchChoices for type 1.
         If g_lSeparatorType = absBatchSeparator Then
-            BatchDefID = g_oclsAbsSession.BatchSepCode()
-            PatchChoices(BatchDefID)
+            PatchChoices(g_oclsAbsSession.BatchSepCode())
         End If
 
     End Sub
@@ -118,14 +116,12 @@ Friend Class frmMain
     End Sub
 
     Private Sub cboSeparator_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cboSeparator.SelectedIndexChanged
-		Dim TempBatchsepcode As Short
         ' SelectedIndex 0 gives type 1 (absBatchSeparator) and 1 gives type 2 (document).
         g_lSeparatorType = cboSeparator.SelectedIndex + 1
 		If g_lSeparatorType = absBatchSeparator Then
-            TempBatchsepcode = g_oclsAbsSession.BatchSepCode()
 			' Zero means no batch separator patch code exists. Everything but cboSeparator is
 			' cleared and disabled.
-			If TempBatchsepcode = 0 Then
+			If g_oclsAbsSession.BatchSepCode() = 0 Then
 				' No batch separator patch code defined
 				TurnSepTypesOff()
 				EnableControls(False)
