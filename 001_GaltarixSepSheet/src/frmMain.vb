@@ -354,15 +354,15 @@ Friend Class frmMain
 
     ' Fill Batch list with current Batch Classes
     Private Sub LoadBatchCombo()
-        Static prior_num_items As Integer
+        Static prior_selected_index As Integer
 
-        prior_num_items = cboBatch.SelectedIndex
+        prior_selected_index = cboBatch.SelectedIndex
         cboBatch.Items.Clear()
 
         GetBatchClass()
         ' Set list index to the item last selected if possible
-        If (cboBatch.Items.Count - 1) >= prior_num_items Then
-            cboBatch.SelectedIndex = prior_num_items
+        If (cboBatch.Items.Count - 1) >= prior_selected_index Then
+            cboBatch.SelectedIndex = prior_selected_index
         ElseIf cboBatch.Items.Count > 1 Then
             cboBatch.SelectedIndex = 1
         End If
