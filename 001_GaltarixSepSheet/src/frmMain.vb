@@ -558,11 +558,11 @@ Friend Class frmMain
 
             ' A fresh PrintDocument reads the system default printer, independent of the settings
             ' chosen for printDocument.
-            Dim printEvents As New Drawing.Printing.PrintDocument
+            Dim defaultPrinterDocument As New Drawing.Printing.PrintDocument
 
-            Using printEvents
+            Using defaultPrinterDocument
                 Try
-                    Dim dpi As Integer = printEvents.DefaultPageSettings.PrinterResolution.X
+                    Dim dpi As Integer = defaultPrinterDocument.DefaultPageSettings.PrinterResolution.X
 
                     If dpi < 600 Then
                         MsgBox(String.Format(My.Resources.strWarnPrinterDpi, dpi), MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, Text)
