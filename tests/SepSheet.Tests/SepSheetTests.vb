@@ -87,7 +87,7 @@ Public Class SepSheetTests
         Return String.Concat(runs.Select(Function(r) If(r > narrow * 1.8, "W", "N")))
     End Function
 
-    ' Job 1: a batch separator sheet, portrait and landscape, with the batch separator's patch code.
+    ' A batch separator sheet, portrait and landscape, with the batch separator's patch code.
     <Fact> Public Sub BatchSeparatorSheetPrintsPatchTInEitherOrientation()
         LoadForm()
         m_form.cboSeparator.SelectedIndex = 0
@@ -105,7 +105,7 @@ Public Class SepSheetTests
         Assert.Equal("", Bars(pages(0), False))
     End Sub
 
-    ' Job 2: a document separator sheet for one form type carries both orientations of the chosen patch.
+    ' A document separator sheet for one form type carries both orientations of the chosen patch.
     <Fact> Public Sub DocumentSeparatorSheetForOneFormType()
         LoadForm()
         m_form.cboSeparator.SelectedIndex = 1
@@ -122,7 +122,7 @@ Public Class SepSheetTests
         Assert.Equal({"Invoice Form B"}, captions.ToArray())
     End Sub
 
-    ' Job 3: print all forms gives one page for each form type, in the order of cboForm.
+    ' Print all forms gives one page for each form type, in the order of cboForm.
     <Fact> Public Sub PrintAllFormsGivesOnePagePerFormType()
         LoadForm()
         m_form.cboSeparator.SelectedIndex = 1
@@ -138,7 +138,7 @@ Public Class SepSheetTests
         Assert.Equal({"Invoice Form A", "Invoice Form B"}, captions.ToArray())
     End Sub
 
-    ' Job 4: the resolution warning is shown once, and only for a printer under 600 dpi.
+    ' The resolution warning is shown once, and only for a printer under 600 dpi.
     <Fact> Public Sub PrinterUnder600DpiIsWarnedOnce()
         LoadForm()
         SetField("m_bPrinterDPIChecked", False)
@@ -151,7 +151,7 @@ Public Class SepSheetTests
         End Using
     End Sub
 
-    ' Job 4: help, about, printer setup and exit run their dialogs and close the program.
+    ' Help, about, printer setup and exit run their dialogs and close the program.
     <Fact> Public Sub HelpAboutPrinterSetupAndExit()
         LoadForm()
         Using closer As New DialogCloser()
