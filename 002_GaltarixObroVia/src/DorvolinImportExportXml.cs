@@ -153,7 +153,7 @@ namespace Galtarix.ObroVia
 			// Take each of the tables in the DataSet
 			foreach (DataTable oDataTable in oDataSet.Tables)
 			{
-				string strDeleted = "";
+				string strDelimiter = "";
 
 				// If there is a primary key defined delete the rows
 				// using the where condition "<PrimaryKey> in (<Row_Ids>)"
@@ -180,9 +180,9 @@ namespace Galtarix.ObroVia
 						// Need to know if to use quotes
 						string strValue = oColumnValues.Format(oDataTable.TableName, oDC.ColumnName, oPkValue, oConnection.FormatterHelper);
 
-						strList += strDeleted + strValue;
+						strList += strDelimiter + strValue;
 
-						strDeleted = ",";
+						strDelimiter = ",";
 					}
 
 					// Create the delete statement (no rows: delete all rows, as below)
@@ -208,7 +208,7 @@ namespace Galtarix.ObroVia
 					{
 						// Each row's condition stands in parentheses, joined with OR
 						string strRowCondition = "";
-						strDeleted = "";
+						strDelimiter = "";
 						// For each primary key element construct
 						// the where condition clause for delete
 						foreach (DataColumn oDataColumn in oDataTable.PrimaryKey)
@@ -219,10 +219,10 @@ namespace Galtarix.ObroVia
 							// Need to know if to use quotes
 							string strValue = oColumnValues.Format(oDataTable.TableName, oDataColumn.ColumnName, oColumnValue, oConnection.FormatterHelper);
 
-							strRowCondition += strDeleted + string.Format("{0} = {1} ",
+							strRowCondition += strDelimiter + string.Format("{0} = {1} ",
 								oDataColumn.ColumnName, strValue);
 
-							strDeleted = "AND ";
+							strDelimiter = "AND ";
 						}
 						if (strRowCondition.Length > 0)
 							strWhereCondition += (strWhereCondition.Length > 0 ? "OR (" : "(") + strRowCondition + ") ";
