@@ -31,7 +31,7 @@ namespace Galtarix.ObroVia
 			{
 				case ObroViaDataTypeEnum.OBROVIA_DATETIME:
 					// Fix for 5.0.0 beta, bug #7529:
-					// Do not allow datetime values with two-dolar number in the year 
+					// Do not allow datetime values with two-digit number in the year 
 					// (first two are ignored by the SQL server).
 					strValue = DateTime.Parse(strValue).ToString( DataElement.GetDateFormat() );
 					

@@ -344,7 +344,7 @@ namespace Galtarix.ObroVia.Dbms.MsSql
 		private string GetMoveClause(string strBackupFile, IDorvolinConnection oConnection,
 			string strRestorePath, bool bUsePathFromBackup, string strSuffix)
 		{
-			// Build together the full connoane db name and the relative
+			// Build together the full logical db name and the relative
 			//   path to the db file
 			// e.g. 'MOVE '{0}' TO '{1}{2}', ...'
 			string strMove = String.Empty;
