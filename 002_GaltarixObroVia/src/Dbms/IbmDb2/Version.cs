@@ -16,7 +16,7 @@ namespace Galtarix.ObroVia.Dbms.IbmDb2
         {
             get
             {
-                DorvolinVersionEnum eDorvolinVersion = 0;
+                DorvolinVersionEnum eDorvolinVersion = DorvolinVersionEnum.DORVOLIN_VERSION_Unknown;
 
                 bool bOpenedConn = this.m_oConnection.IsOpen();
                 if ( !bOpenedConn )
@@ -44,7 +44,7 @@ namespace Galtarix.ObroVia.Dbms.IbmDb2
         {
             const int nMajorVersionV91 = 901;
 
-            DorvolinVersionEnum eDorvolinVersion = 0;
+            DorvolinVersionEnum eDorvolinVersion = DorvolinVersionEnum.DORVOLIN_VERSION_Unknown;
 
             int nMajorVersion = ReadMajorVersion();
             if (nMajorVersion == nMajorVersionV91)
