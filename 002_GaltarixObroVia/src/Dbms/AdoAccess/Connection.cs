@@ -178,8 +178,7 @@ namespace Galtarix.ObroVia.Dbms.AdoAccess
         {
             get 
             {
-                IDorvolinSQLFormatterHelper formatter = new FormatterHelper();
-                return formatter;
+                return new FormatterHelper();
             }
         }
 
@@ -236,8 +235,7 @@ namespace Galtarix.ObroVia.Dbms.AdoAccess
         /// <returns>A Boolean.</returns>
         public override bool IsOpen()
         {
-            bool bOpen = ((m_oConnection.State == System.Data.ConnectionState.Open));
-            return bOpen;
+            return m_oConnection.State == System.Data.ConnectionState.Open;
         }
 
         /// <summary>
@@ -483,8 +481,7 @@ namespace Galtarix.ObroVia.Dbms.AdoAccess
             {
                 oCommand = GetDbCommand(strSQL, System.Data.CommandType.Text);
                 dataReader = oCommand.ExecuteReader();
-                IDorvolinDataReader dorvolinReader = new DorvolinDataReader(dataReader);
-                return dorvolinReader;
+                return new DorvolinDataReader(dataReader);
             }
             catch(Exception exc)
             {

@@ -10,15 +10,12 @@ namespace Galtarix.ObroVia.Dbms.IbmDb2
 		public override string DateFormat(string strDate)
 		{
 			// The timestamp format contains microseconds.
-			string strNewDate = string.Format(strDate.Length < 26 ? "'{0}.000000'" : "'{0}'", strDate);
-
-			return( strNewDate );
+			return string.Format(strDate.Length < 26 ? "'{0}.000000'" : "'{0}'", strDate);
 		}	
 		
 		public override string ReplaceSingleQuotes(string strValue)
 		{
-			string strNewValue = strValue.Replace("'", "' || '''' || N'");
-			return( strNewValue );
+			return strValue.Replace("'", "' || '''' || N'");
 		}
 	}
 }

@@ -24,10 +24,8 @@ namespace Galtarix.ObroVia.Dbms.Oracle
         {
             get
             {
-                string strConn = string.Format( "Data Source={0};User Id={1};Password={2};Pooling=false;", 
+                return string.Format( "Data Source={0};User Id={1};Password={2};Pooling=false;", 
                     m_oConfig.OracleServiceName, m_oConfig.OracleUserID, m_oConfig.OraclePassword );
-                
-                return strConn;
             }
         }
     }

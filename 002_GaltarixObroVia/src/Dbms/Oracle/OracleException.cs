@@ -250,8 +250,7 @@ namespace Galtarix.ObroVia.Dbms.Oracle
 			System.Reflection.PropertyInfo oNumberProperty = oOracleErrorType.GetProperty("Number");
 			object oNumericPropertyResult = oNumberProperty.GetValue(oOracleError, null);
 			int nOracleErrorNumber = (int)oNumericPropertyResult;
-			string strOracleErrorMessage = "ORA-" + string.Format("{0:00000}:", nOracleErrorNumber);
-			return strOracleErrorMessage;
+			return "ORA-" + string.Format("{0:00000}:", nOracleErrorNumber);
 		}
 	}
 }
