@@ -46,7 +46,7 @@ namespace Galtarix.ObroVia
 
 		internal static void Raise(ObroViaErrorEnum eError)
 		{
-			throw new ObroViaException(eError, eError.ToString(), (Exception)null);
+			throw new ObroViaException(eError, eError.ToString(), null);
 		}
 
 		internal static void Raise(ObroViaErrorEnum eError, Exception oException)
