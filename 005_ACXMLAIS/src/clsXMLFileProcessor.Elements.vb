@@ -136,7 +136,7 @@ Partial Public Class clsXMLFileProcessor
         Catch ex As Exception
             Dim lError As Integer = Err.Number
             If IsOurException(lError) Then
-                oBatchElement.SetErrorInfo(lError - 9000, Err.Description)
+                oBatchElement.SetErrorInfo(lError - g_lErrorBase, Err.Description)
             Else
                 oBatchElement.SetErrorInfo(DorvolinAIErr.DorvolinAIErrSystem, SystemErrorProcess(lError, Err.Source, Err.Description))
             End If

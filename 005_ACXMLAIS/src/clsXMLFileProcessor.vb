@@ -349,7 +349,7 @@ Partial Public Class clsXMLFileProcessor
                                 Utility.FinalReleaseComObject(m_oImportLogin.Login(m_strDefUserID, m_strDefPassword))
                                 Exit Do
                             Catch ex As COMException
-                                Threading.Thread.Sleep(300)
+                                Threading.Thread.Sleep(DELAY_LOGIN_TIME)
                                 RetryLogin(ex, nRetry)
                             End Try
                         Loop
@@ -453,7 +453,7 @@ Partial Public Class clsXMLFileProcessor
             Dim strErrMsg As String
             ' The resource name is built from the code plus 9000; for example, code 5 looks up
             ' "str9005".
-            strError = String.Format(My.Resources.ResourceManager.GetString("str" & (lErrorCode + 9000)), strParameter)
+            strError = String.Format(My.Resources.ResourceManager.GetString("str" & (lErrorCode + g_lErrorBase)), strParameter)
             strErrMsg = My.Resources.ResourceManager.GetString("strErrorCodeFormat")
             strErrMsg = String.Format(strErrMsg, CLng(lErrorCode), strError)
 
@@ -563,7 +563,7 @@ Partial Public Class clsXMLFileProcessor
                                 m_oApp = m_oImportLogin.Login(m_strUserID, m_strPassword)
                                 Exit Do
                             Catch ex As COMException
-                                Threading.Thread.Sleep(300)
+                                Threading.Thread.Sleep(DELAY_LOGIN_TIME)
                                 RetryLogin(ex, nRetry)
                             End Try
                         Loop
@@ -671,7 +671,7 @@ Partial Public Class clsXMLFileProcessor
         Exit Sub
 
 ExpectedBatchTotalsError:
-        If Err.Number = 9004 Then 'For now only
+        If Err.Number = DorvolinAIErr.DorvolinAIErrReqExpBatchTotal + g_lErrorBase Then 'For now only
             Err.Raise(Err.Number)
         ElseIf (m_bDeleteBatchOnError) Then
             Err.Raise(Err.Number)
@@ -930,7 +930,7 @@ ExpectedBatchTotalsError:
         Catch OpenLogFileException As OpenLogFileException
         End Try
         If Not m_oImportLogin Is Nothing Then
-            m_oImportLogin.LogError(lErrorCode, 9000, lErrorCode + 9000, strMessage, Err.Source, Err.Erl)
+            m_oImportLogin.LogError(lErrorCode, g_lErrorBase, lErrorCode + g_lErrorBase, strMessage, Err.Source, Err.Erl)
         End If
         If Not m_oImportSessionElement Is Nothing Then
             m_oImportSessionElement.SetErrorInfo(lErrorCode, strMessage)
@@ -953,11 +953,11 @@ ExpectedBatchTotalsError:
     ''' </summary>
     Private Sub ErrorThrow(ByVal lErrorCode As DorvolinAIErr, Optional ByVal strMessage As String = "")
         m_bFileError = True
-        Err.Raise(lErrorCode + 9000, , strMessage)
+        Err.Raise(lErrorCode + g_lErrorBase, , strMessage)
     End Sub
     Private Function IsOurException(ByVal lErrorCode As Integer) As Boolean
         ' Inclusive range 9000 to 9031.
-        IsOurException = (lErrorCode >= 9000 And lErrorCode <= 9031)
+        IsOurException = (lErrorCode >= g_lErrorBase And lErrorCode <= g_lErrorBase + DorvolinAIErrLast)
     End Function
     ''' <summary>
     ''' The file's UserID is used only when it is non-empty. Password and DeleteBatchOnError
@@ -1015,14 +1015,14 @@ ExpectedBatchTotalsError:
         ret = ReadFile(hFileHandle, strFileData, lFileLen, lNumOfBytesRead, 0)
 
         If Not ret Then
-            Err.Raise(9015, , New System.ComponentModel.Win32Exception(Err.LastDllError).Message)
+            Err.Raise(DorvolinAIErr.DorvolinAIErrXMLFile + g_lErrorBase, , New System.ComponentModel.Win32Exception(Err.LastDllError).Message)
         Else
             ' The bytes are copied into the per-instance temp file and the XML is loaded from
             ' there, because the source stays open for writing until the error information has
             ' been written back.
             Dim hFileHandleTemp As SafeFileHandle = CreateFile(m_strTempFile, GENERIC_WRITE, FILE_SHARE_READ Or FILE_SHARE_WRITE, 0, CREATE_ALWAYS, FILE_FLAG_SEQUENTIAL_SCAN, 0)
             If hFileHandleTemp.IsInvalid Then 'did not open
-                Err.Raise(9015, , New System.ComponentModel.Win32Exception(Err.LastDllError).Message)
+                Err.Raise(DorvolinAIErr.DorvolinAIErrXMLFile + g_lErrorBase, , New System.ComponentModel.Win32Exception(Err.LastDllError).Message)
             Else
                 Try
                     Dim lNumberOfBytesWritten As Integer
@@ -1035,7 +1035,7 @@ ExpectedBatchTotalsError:
                     ret = WriteFile(hFileHandleTemp, strFileData, lFileLen, lNumberOfBytesWritten, 0)
 
                     If Not ret Then
-                        Err.Raise(9015, , New System.ComponentModel.Win32Exception(Err.LastDllError).Message)
+                        Err.Raise(DorvolinAIErr.DorvolinAIErrXMLFile + g_lErrorBase, , New System.ComponentModel.Win32Exception(Err.LastDllError).Message)
                     End If
                 Finally
                     hFileHandleTemp.Dispose()
