@@ -15,7 +15,7 @@ Public Class ErrorFormatter
     Public Function Format(ByVal eErrorCode As DorvolinAIErr) As String
         ' The resource key is "str" followed by the code plus 9000; for example, code 16 looks up
         ' "str9016". If no resource has that name, GetString returns Nothing.
-        Dim strResourceString As String = "str" + (CInt(eErrorCode) + g_lErrorBase).ToString()
+        Dim strResourceString As String = "str" + (eErrorCode + g_lErrorBase).ToString()
         Dim strError As String = My.Resources.ResourceManager.GetString(strResourceString)
         Return strError
     End Function

@@ -82,7 +82,7 @@ Public Class ErrorLogger
     Private Sub LogError(ByVal eErrorCode As DorvolinAIErr, ByVal strMessage As String, ByVal strStackTrace As String)
         ' Passes both the raw code and the same code plus 9000 that ErrorFormatter uses for its
         ' resource key, so code 16 is logged together with 9016.
-        m_oImportLogin.LogError(CInt(eErrorCode), g_lErrorBase, g_lErrorBase + CInt(eErrorCode), strMessage, strStackTrace, 0)
+        m_oImportLogin.LogError(eErrorCode, g_lErrorBase, g_lErrorBase + eErrorCode, strMessage, strStackTrace, 0)
     End Sub
 
 End Class

@@ -1144,7 +1144,7 @@ ExpectedBatchTotalsError:
     Private Sub RetryLogin(ByRef oEx As COMException, nTry As Integer)
 
         Select Case oEx.ErrorCode
-            Case CType(&H800706BE, Integer), CType(&H800A01CE, Integer)
+            Case &H800706BE, &H800A01CE
                 Utility.FinalReleaseComObject(m_oApp)
                 Utility.FinalReleaseComObject(m_oImportLogin)
                 InitLogin(False)
