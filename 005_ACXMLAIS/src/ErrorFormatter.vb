@@ -16,8 +16,7 @@ Public Class ErrorFormatter
         ' The resource key is "str" followed by the code plus 9000; for example, code 16 looks up
         ' "str9016". If no resource has that name, GetString returns Nothing.
         Dim strResourceString As String = "str" + (eErrorCode + g_lErrorBase).ToString()
-        Dim strError As String = My.Resources.ResourceManager.GetString(strResourceString)
-        Return strError
+        Return My.Resources.ResourceManager.GetString(strResourceString)
     End Function
 
     ''' <summary>
@@ -31,7 +30,6 @@ Public Class ErrorFormatter
         Dim strError As String = Format(eErrorCode)
         ' The parameter fills the {0} placeholder. A message without a placeholder drops the
         ' parameter, and a Nothing message makes String.Format throw.
-        strError = String.Format(strError, strParameter)
-        Return strError
+        Return String.Format(strError, strParameter)
     End Function
 End Class

@@ -131,7 +131,6 @@ Public Class LogTraceListener
 
     Protected Function FormatMessage(ByVal strMessage As String) As String
         Dim strText As String
-        Dim strFormatted As String
         Dim strTime As String
         ' Tab-separated messages that start with DefaultSource are reduced to their second and
         ' fourth fields.
@@ -143,8 +142,7 @@ Public Class LogTraceListener
         End If
         strTime = DateTime.Now.ToLongTimeString()
         ' The result has the form "time<TAB>text".
-        strFormatted = String.Format("{0}" & vbTab & "{1}", strTime, strText)
-        Return strFormatted
+        Return String.Format("{0}" & vbTab & "{1}", strTime, strText)
     End Function
 
     Protected Sub ParseCommandLine(ByVal strCommandLine As String)

@@ -536,7 +536,6 @@ Partial Public Class clsXMLFileProcessor
                     ' A malformed XML file sets cancel, which stops the polling loop and leaves
                     ' the file in place.
                     m_bCancel = True
-                    Dim lErrNumber As Integer = Err.Number
                     Dim strError As String = String.Format(My.Resources.strXMLFormatError, m_strXMLFileName) & XMLEx.Message
                     ErrorProcess(DorvolinAIErr.DorvolinAIErrXmlFormat, strError)
                     FireDisplayMessage(strError)
