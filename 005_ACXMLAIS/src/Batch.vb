@@ -122,9 +122,9 @@ Friend Class clsBatchElement
             Dim collBatchFields As New List(Of clsBatchFieldElement)
             ' A missing child is reported through IsNull on the returned element rather than as
             ' Nothing, so both checks below are needed to reach an empty list.
-            Dim project As DataElement = DataElement.FindChildElementByName("BatchFields")
-            If Not project.IsNull Then
-                Dim collBatchFieldElements As List(Of DataElement) = project.FindChildElementsByName("BatchField")
+            Dim oBatchFields As DataElement = DataElement.FindChildElementByName("BatchFields")
+            If Not oBatchFields.IsNull Then
+                Dim collBatchFieldElements As List(Of DataElement) = oBatchFields.FindChildElementsByName("BatchField")
                 If Not collBatchFieldElements Is Nothing Then
 
 
@@ -150,9 +150,9 @@ Friend Class clsBatchElement
     Public ReadOnly Property ExpectedBatchTotals() As List(Of clsExpBatchTotalElement)
         Get
             Dim collExpBatchTotals As New List(Of clsExpBatchTotalElement)
-            Dim project As DataElement = DataElement.FindChildElementByName("ExpectedBatchTotals")
-            If Not project.IsNull Then
-                Dim collExpBatchTotElements As List(Of DataElement) = project.FindChildElementsByName("ExpectedBatchTotal")
+            Dim oExpBatchTotals As DataElement = DataElement.FindChildElementByName("ExpectedBatchTotals")
+            If Not oExpBatchTotals.IsNull Then
+                Dim collExpBatchTotElements As List(Of DataElement) = oExpBatchTotals.FindChildElementsByName("ExpectedBatchTotal")
                 If Not collExpBatchTotElements Is Nothing Then
 
 
@@ -178,9 +178,9 @@ Friend Class clsBatchElement
     Public ReadOnly Property Folders() As List(Of clsFolderElement)
         Get
             Dim collFolderElements As New List(Of clsFolderElement)
-            Dim project As DataElement = DataElement.FindChildElementByName("Folders")
-            If Not project.IsNull Then
-                Dim collFldrElements As List(Of DataElement) = project.FindChildElementsByName("Folder")
+            Dim oFolders As DataElement = DataElement.FindChildElementByName("Folders")
+            If Not oFolders.IsNull Then
+                Dim collFldrElements As List(Of DataElement) = oFolders.FindChildElementsByName("Folder")
                 If Not collFldrElements Is Nothing Then
 
                     For Each folderElement As DataElement In collFldrElements
@@ -209,10 +209,10 @@ Friend Class clsBatchElement
             Dim collDocElements As New List(Of clsDocumentElement)
             Dim vollDocument As DataElement = DataElement.FindChildElementByName("Documents")
             If Not vollDocument.IsNull Then
-                Dim collFoldElements As List(Of DataElement) = vollDocument.FindChildElementsByName("Document")
-                If Not collFoldElements Is Nothing Then
+                Dim collDocumentElements As List(Of DataElement) = vollDocument.FindChildElementsByName("Document")
+                If Not collDocumentElements Is Nothing Then
 
-                    For Each docElement As DataElement In collFoldElements
+                    For Each docElement As DataElement In collDocumentElements
                         Dim oDocElement As New clsDocumentElement
                         oDocElement.DataElement = docElement
                         collDocElements.Add(oDocElement)
@@ -280,9 +280,9 @@ Friend Class clsBatchElement
             ' documents come from DocumentPages.
             Dim volBatchPages As DataElement = DataElement.FindChildElementByName("Pages")
             If Not volBatchPages.IsNull Then
-                Dim collBatchElements As List(Of DataElement) = volBatchPages.FindChildElementsByName("Page")
-                If Not collBatchElements Is Nothing Then
-                    For Each pageElement As DataElement In collBatchElements
+                Dim collBatchPageElements As List(Of DataElement) = volBatchPages.FindChildElementsByName("Page")
+                If Not collBatchPageElements Is Nothing Then
+                    For Each pageElement As DataElement In collBatchPageElements
                         Dim oPageElement As New clsPageElement
                         oPageElement.DataElement = pageElement
                         collPageElements.Add(oPageElement)

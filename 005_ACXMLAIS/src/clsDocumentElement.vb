@@ -46,11 +46,11 @@ Friend Class clsDocumentElement
             ' are missing.
             Dim vollDocPages As DataElement = DataElement.FindChildElementByName("Pages")
             If Not vollDocPages.IsNull Then
-                Dim collBatchElements As List(Of DataElement) = vollDocPages.FindChildElementsByName("Page")
-                If Not collBatchElements Is Nothing Then
+                Dim collDocPageElements As List(Of DataElement) = vollDocPages.FindChildElementsByName("Page")
+                If Not collDocPageElements Is Nothing Then
 
 
-                    For Each pageElement As DataElement In collBatchElements
+                    For Each pageElement As DataElement In collDocPageElements
                         Dim oPageElement As New clsPageElement
                         oPageElement.DataElement = pageElement
 
@@ -78,11 +78,11 @@ Friend Class clsDocumentElement
             ' Tables, then TableRows, then IndexFields.
             Dim volDocIndexFields As DataElement = DataElement.FindChildElementByName("IndexFields")
             If Not volDocIndexFields.IsNull Then
-                Dim collBatchElements As List(Of DataElement) = volDocIndexFields.FindChildElementsByName("IndexField")
-                If Not collBatchElements Is Nothing Then
+                Dim collIndexFieldElements As List(Of DataElement) = volDocIndexFields.FindChildElementsByName("IndexField")
+                If Not collIndexFieldElements Is Nothing Then
 
 
-                    For Each idxFldElement As DataElement In collBatchElements
+                    For Each idxFldElement As DataElement In collIndexFieldElements
                         Dim oIndexField As New clsIndexFieldElement
                         oIndexField.DataElement = idxFldElement
                         collIndexFields.Add(oIndexField)

@@ -46,9 +46,9 @@ Friend Class clsFolderElement
             Dim collDocElements As New List(Of clsDocumentElement)
             Dim vollDocument As DataElement = DataElement.FindChildElementByName("Documents")
             If Not vollDocument.IsNull Then
-                Dim collFoldElements As List(Of DataElement) = vollDocument.FindChildElementsByName("Document")
-                If Not collFoldElements Is Nothing Then
-                    For Each docElement As DataElement In collFoldElements
+                Dim collDocumentElements As List(Of DataElement) = vollDocument.FindChildElementsByName("Document")
+                If Not collDocumentElements Is Nothing Then
+                    For Each docElement As DataElement In collDocumentElements
                         Dim oDocElement As New clsDocumentElement
                         oDocElement.DataElement = docElement
                         collDocElements.Add(oDocElement)
@@ -74,10 +74,10 @@ Friend Class clsFolderElement
             Dim collIndexFields As New List(Of clsIndexFieldElement)
             Dim volDocIndexFields As DataElement = DataElement.FindChildElementByName("IndexFields")
             If Not volDocIndexFields.IsNull Then
-                Dim collBatchElements As List(Of DataElement) = volDocIndexFields.FindChildElementsByName("IndexField")
-                If Not collBatchElements Is Nothing Then
+                Dim collIndexFieldElements As List(Of DataElement) = volDocIndexFields.FindChildElementsByName("IndexField")
+                If Not collIndexFieldElements Is Nothing Then
 
-                    For Each idxFldElement As DataElement In collBatchElements
+                    For Each idxFldElement As DataElement In collIndexFieldElements
                         Dim oIndexField As New clsIndexFieldElement
                         oIndexField.DataElement = idxFldElement
                         collIndexFields.Add(oIndexField)
@@ -100,9 +100,9 @@ Friend Class clsFolderElement
             ' Returns one level of subfolders. Deeper nesting needs a repeated walk through each
             ' returned folder's Folders.
             Dim collFolderElements As New List(Of clsFolderElement)
-            Dim project As DataElement = DataElement.FindChildElementByName("Folders")
-            If Not project.IsNull Then
-                Dim collFldrElements As List(Of DataElement) = project.FindChildElementsByName("Folder")
+            Dim oFolders As DataElement = DataElement.FindChildElementByName("Folders")
+            If Not oFolders.IsNull Then
+                Dim collFldrElements As List(Of DataElement) = oFolders.FindChildElementsByName("Folder")
                 If Not collFldrElements Is Nothing Then
 
 

@@ -139,13 +139,13 @@ Friend Class clsImportSessionElement
             ' when Batches is missing.
             Dim oBatches As DataElement = DataElement.FindChildElementByName("Batches")
             If Not oBatches.IsNull Then
-                Dim collExportSesEle As List(Of DataElement) = oBatches.FindChildElementsByName("Batch")
-                If Not collExportSesEle Is Nothing Then
+                Dim collBatchElements As List(Of DataElement) = oBatches.FindChildElementsByName("Batch")
+                If Not collBatchElements Is Nothing Then
 
-                    For Each BacthElement As DataElement In collExportSesEle
-                        Dim oBacthElement As New clsBatchElement
-                        oBacthElement.DataElement = BacthElement
-                        lstBatches.Add(oBacthElement)
+                    For Each BatchElement As DataElement In collBatchElements
+                        Dim oBatchElement As New clsBatchElement
+                        oBatchElement.DataElement = BatchElement
+                        lstBatches.Add(oBatchElement)
                     Next
                 End If
             End If
