@@ -411,10 +411,10 @@ Partial Public Class clsXMLFileProcessor
                     m_bLogStartPolling = False
                 End If
                 My.Application.Log.WriteEntry(String.Format(My.Resources.strPolling, strPollingDir), TraceEventType.Verbose)
-                Dim structFileData As List(Of String)
+                Dim oFileNames As List(Of String)
 
                 Try
-                    structFileData = GetPollingFiles()
+                    oFileNames = GetPollingFiles()
                 Catch oIOException As IO.IOException
                     FireDisplayFinalMessage(oIOException.Message)
                     Return False
@@ -422,7 +422,7 @@ Partial Public Class clsXMLFileProcessor
                     FireDisplayFinalMessage(oException.Message)
                     Return False
                 End Try
-                For Each strFileName As String In structFileData
+                For Each strFileName As String In oFileNames
                     m_strXMLFileName = strFileName
                     Try
                         FileProcess()
@@ -469,7 +469,7 @@ Partial Public Class clsXMLFileProcessor
     End Function
     Private Function GetPollingFiles() As List(Of String)
 
-        Dim structFileData As New List(Of String), str As String
+        Dim oFileNames As New List(Of String), str As String
 
 
         ' Errors creating a directory are recorded and then rethrown; DoProcessFiles turns them
@@ -503,18 +503,18 @@ Partial Public Class clsXMLFileProcessor
             ' same XML path twice.
             For Each str In IO.Directory.GetFiles(m_strControlDir)
                 str = IO.Path.Combine(m_strPollDir, IO.Path.GetFileNameWithoutExtension(str) & ".xml")
-                structFileData.Add(str)
+                oFileNames.Add(str)
             Next str
         Else
             ' A three-letter extension in a GetFiles pattern also matches longer extensions that
             ' start with it, so names like a.xmlx are picked up too.
             For Each str In IO.Directory.GetFiles(m_strPollDir, "*.xml")
                 str = IO.Path.Combine(m_strPollDir, IO.Path.GetFileName(str))
-                structFileData.Add(str)
+                oFileNames.Add(str)
             Next str
         End If
 
-        Return structFileData
+        Return oFileNames
 
     End Function
     ''' <summary>
