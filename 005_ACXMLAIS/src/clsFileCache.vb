@@ -24,7 +24,7 @@ Friend Class clsFileCache
    Public Event CachingFiles(ByVal lCurrent As Integer, ByVal lMax As Integer, ByRef bCancel As Boolean)
    Public Event ProcessingFiles(ByVal lCurrent As Integer, ByVal lMax As Integer)
 
-   Private Sub Class_Initialize_Renamed()
+   Private Sub Class_Initialize()
       ' Must run first, because ClearCache(True) clears m_oFileNamesProcessed, which would
       ' otherwise be Nothing.
       Me.ResetFileNames()
@@ -32,7 +32,7 @@ Friend Class clsFileCache
    End Sub
 
    Public Sub New()
-      Class_Initialize_Renamed()
+      Class_Initialize()
    End Sub
 
    Public Sub ClearCache(ByVal bClearProcessedFiles As Boolean)
@@ -219,14 +219,14 @@ Friend Class clsFileCache
    End Sub
 
    Private Sub CacheCollection(ByRef oBatch As Galtarix.AscentCaptureModule.Batch, ByRef oFileCollection As List(Of clsCachedFile))
-      On Error GoTo Err_Renamed
+      On Error GoTo CacheCollectionError
 
       ' Errors stop here: LoadCollection has already rolled the batch back, and the invalid flag
       ' skips later chunks.
       Me.LoadCollection(oBatch, oFileCollection)
       Exit Sub
 
-Err_Renamed:
+CacheCollectionError:
       Me.m_bCacheInvalid = True
    End Sub
 

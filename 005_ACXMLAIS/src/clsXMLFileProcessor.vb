@@ -647,7 +647,7 @@ Partial Public Class clsXMLFileProcessor
                     Exit For
                 End If
             Next oBatchElement
-        Catch ioException As Exception
+        Catch ex As Exception
             FireProcessingBatch("", "")
             Throw
         End Try
