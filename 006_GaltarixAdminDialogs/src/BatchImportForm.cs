@@ -97,7 +97,7 @@ namespace Galtarix.AdminDialogs
 			try
 			{
 				// assign the database to the object for use in the business logic layer
-				m_work.SetDatabase((Galtarix.IKdoLib.IKdoDatabase)m_oKdbObj);
+				m_work.SetDatabase(m_oKdbObj);
 
 				// clear the container the first time
 				m_work.RemoveAll();
