@@ -270,13 +270,13 @@ namespace Galtarix.AdminDialogs
 				m_work.DestinationDirectory = AscentInfo.ServerPath;
 
 				// perform the transfer
-				frmMain oImportForm1 = new frmMain(m_work);
-				oImportForm1.lblCaption.Text = AdminDialogResources.Importing;
+				frmMain oImportForm = new frmMain(m_work);
+				oImportForm.lblCaption.Text = AdminDialogResources.Importing;
 
 				// always copy the sample pages
 				m_work.CopySamplePages = true;
 
-				oImportForm1.ClearScreen();
+				oImportForm.ClearScreen();
 
 				// batch class settings 
 				Work.TransferModes nMode = Work.TransferModes.Replace;
@@ -317,7 +317,7 @@ namespace Galtarix.AdminDialogs
 
 					// do the transfer
 					string imageDirDestParam = "";
-					oImportForm1.Transfer(imageDirDestParam);
+					oImportForm.Transfer(imageDirDestParam);
 
 					// assure that any and all profile changes become visible immediately
 					// according to requirements, perform this step only if importing KCNS
