@@ -66,7 +66,7 @@ namespace Galtarix.AdminDialogs
             this.tabUserProfiles = new System.Windows.Forms.TabPage();
             this.chkExportUserProfiles = new System.Windows.Forms.CheckBox();
             this.txtSaveAs = new System.Windows.Forms.TextBox();
-            this.label1 = new System.Windows.Forms.Label();
+            this.lblSaveAs = new System.Windows.Forms.Label();
             this.btnSaveAs = new System.Windows.Forms.Button();
             this.saveFileDialog = new System.Windows.Forms.SaveFileDialog();
             this.tabImport.SuspendLayout();
@@ -216,10 +216,10 @@ namespace Galtarix.AdminDialogs
             this.txtSaveAs.Name = "txtSaveAs";
             this.txtSaveAs.ReadOnly = true;
             // 
-            // label1
+            // lblSaveAs
             // 
-            resources.ApplyResources(this.label1, "label1");
-            this.label1.Name = "label1";
+            resources.ApplyResources(this.lblSaveAs, "lblSaveAs");
+            this.lblSaveAs.Name = "lblSaveAs";
             // 
             // btnSaveAs
             // 
@@ -235,7 +235,7 @@ namespace Galtarix.AdminDialogs
             this.CancelButton = this.buttonCancel;
             this.Controls.Add(this.btnSaveAs);
             this.Controls.Add(this.tabImport);
-            this.Controls.Add(this.label1);
+            this.Controls.Add(this.lblSaveAs);
             this.Controls.Add(this.buttonExport);
             this.Controls.Add(this.txtSaveAs);
             this.Controls.Add(this.buttonHelp);
@@ -278,7 +278,7 @@ namespace Galtarix.AdminDialogs
         private System.Windows.Forms.CheckBox chkExportKCNSProfiles;
         private System.Windows.Forms.CheckBox chkExportUserProfiles;
         private System.Windows.Forms.Button btnSaveAs;
-        private System.Windows.Forms.Label label1;
+        private System.Windows.Forms.Label lblSaveAs;
         private System.Windows.Forms.TextBox txtSaveAs;
         private System.Windows.Forms.SaveFileDialog saveFileDialog;
     }
