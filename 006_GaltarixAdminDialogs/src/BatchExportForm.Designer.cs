@@ -51,7 +51,7 @@ namespace Galtarix.AdminDialogs
             this.buttonCancel = new System.Windows.Forms.Button();
             this.buttonHelp = new System.Windows.Forms.Button();
             this.buttonExport = new System.Windows.Forms.Button();
-            this.tabImport = new System.Windows.Forms.TabControl();
+            this.tabExport = new System.Windows.Forms.TabControl();
             this.tabBatchClasses = new System.Windows.Forms.TabPage();
             this.buttonRemoveAll = new System.Windows.Forms.Button();
             this.buttonRemove = new System.Windows.Forms.Button();
@@ -69,7 +69,7 @@ namespace Galtarix.AdminDialogs
             this.lblSaveAs = new System.Windows.Forms.Label();
             this.btnSaveAs = new System.Windows.Forms.Button();
             this.saveFileDialog = new System.Windows.Forms.SaveFileDialog();
-            this.tabImport.SuspendLayout();
+            this.tabExport.SuspendLayout();
             this.tabBatchClasses.SuspendLayout();
             this.tabKCNSProfiles.SuspendLayout();
             this.tabUserProfiles.SuspendLayout();
@@ -97,14 +97,14 @@ namespace Galtarix.AdminDialogs
             this.buttonExport.UseVisualStyleBackColor = true;
             this.buttonExport.Click += new System.EventHandler(this.buttonExport_Click);
             // 
-            // TabImport
+            // TabExport
             // 
-            this.tabImport.Controls.Add(this.tabBatchClasses);
-            this.tabImport.Controls.Add(this.tabKCNSProfiles);
-            this.tabImport.Controls.Add(this.tabUserProfiles);
-            resources.ApplyResources(this.tabImport, "tabImport");
-            this.tabImport.Name = "tabImport";
-            this.tabImport.SelectedIndex = 0;
+            this.tabExport.Controls.Add(this.tabBatchClasses);
+            this.tabExport.Controls.Add(this.tabKCNSProfiles);
+            this.tabExport.Controls.Add(this.tabUserProfiles);
+            resources.ApplyResources(this.tabExport, "tabExport");
+            this.tabExport.Name = "tabExport";
+            this.tabExport.SelectedIndex = 0;
             // 
             // TabBatchClasses
             // 
@@ -234,7 +234,7 @@ namespace Galtarix.AdminDialogs
             this.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font;
             this.CancelButton = this.buttonCancel;
             this.Controls.Add(this.btnSaveAs);
-            this.Controls.Add(this.tabImport);
+            this.Controls.Add(this.tabExport);
             this.Controls.Add(this.lblSaveAs);
             this.Controls.Add(this.buttonExport);
             this.Controls.Add(this.txtSaveAs);
@@ -247,7 +247,7 @@ namespace Galtarix.AdminDialogs
             this.ShowIcon = false;
             this.ShowInTaskbar = false;
             this.FormClosed += new System.Windows.Forms.FormClosedEventHandler(this.BatchExportForm_FormClosed);
-            this.tabImport.ResumeLayout(false);
+            this.tabExport.ResumeLayout(false);
             this.tabBatchClasses.ResumeLayout(false);
             this.tabBatchClasses.PerformLayout();
             this.tabKCNSProfiles.ResumeLayout(false);
@@ -263,7 +263,7 @@ namespace Galtarix.AdminDialogs
         private System.Windows.Forms.Button buttonCancel;
         private System.Windows.Forms.Button buttonHelp;
         private System.Windows.Forms.Button buttonExport;
-        private System.Windows.Forms.TabControl tabImport;
+        private System.Windows.Forms.TabControl tabExport;
         private System.Windows.Forms.TabPage tabBatchClasses;
         private System.Windows.Forms.TabPage tabKCNSProfiles;
         private System.Windows.Forms.TabPage tabUserProfiles;

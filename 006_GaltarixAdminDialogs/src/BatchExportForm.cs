@@ -351,16 +351,16 @@ namespace Galtarix.AdminDialogs
 
         protected void ShowHelp()
         {
-            int nSelectedIndex = tabImport.SelectedIndex;
-            if (nSelectedIndex == tabImport.TabPages.IndexOf(tabBatchClasses))
+            int nSelectedIndex = tabExport.SelectedIndex;
+            if (nSelectedIndex == tabExport.TabPages.IndexOf(tabBatchClasses))
             {
                 ShowHelpTopic(cm_nBatchClassTabHelpID);
             }
-            else if (nSelectedIndex == tabImport.TabPages.IndexOf(tabKCNSProfiles))
+            else if (nSelectedIndex == tabExport.TabPages.IndexOf(tabKCNSProfiles))
             {
                 ShowHelpTopic(cm_nKCNSProfilesTabHelpID);
             }
-            else if (nSelectedIndex == tabImport.TabPages.IndexOf(tabUserProfiles))
+            else if (nSelectedIndex == tabExport.TabPages.IndexOf(tabUserProfiles))
             {
                 ShowHelpTopic(cm_nUserProfilesTabHelpID);
             }

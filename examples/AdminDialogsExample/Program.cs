@@ -191,7 +191,7 @@ namespace AdminDialogsExample
             }
             if (Flag("--help-tabs"))
             {
-                TabControl oTabs = Find<TabControl>(oForm, "tabImport");
+                TabControl oTabs = Find<TabControl>(oForm, bExport ? "tabExport" : "tabImport");
                 for (int i = 0; i < oTabs.TabCount; i++)
                 {
                     oTabs.SelectedIndex = i;

@@ -316,7 +316,7 @@ namespace AdminDialogs.Tests
                 Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", strViewer);
                 BatchExportForm oForm = new BatchExportForm();
                 oForm.InitDialog(new AbsAdminSession());
-                TabControl oTabs = Driver.Find<TabControl>(oForm, "tabImport");
+                TabControl oTabs = Driver.Find<TabControl>(oForm, "tabExport");
                 for (int i = 0; i < oTabs.TabCount; i++)
                 {
                     oTabs.SelectedIndex = i;
