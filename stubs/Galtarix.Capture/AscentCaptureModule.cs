@@ -438,6 +438,15 @@ namespace Galtarix.AscentCaptureModule
         }
 
         public IEnumerator GetEnumerator() { return m_oItems.GetEnumerator(); }
+
+        /// <summary>The item whose name is strName, case ignored; else the import error nCode, "No {strWhat} {strName}.".</summary>
+        protected T ByName(Func<T, string> fnName, string strName, int nCode, string strWhat)
+        {
+            int i = m_oItems.FindIndex(o => string.Equals(fnName(o), strName, StringComparison.OrdinalIgnoreCase));
+            if (i < 0)
+                throw ImportError.Make(nCode, "No " + strWhat + " " + strName + ".");
+            return m_oItems[i];
+        }
     }
 
     public class FormTypes : Coll<FormType>
@@ -446,13 +455,7 @@ namespace Galtarix.AscentCaptureModule
 
         public FormType this[string strName]
         {
-            get
-            {
-                FormType o = m_oItems.Find(f => string.Equals(f.Name, strName, StringComparison.OrdinalIgnoreCase));
-                if (o == null)
-                    throw ImportError.Make(ImportError.NoFormType, "No form type " + strName + ".");
-                return o;
-            }
+            get { return ByName(f => f.Name, strName, ImportError.NoFormType, "form type"); }
         }
     }
 
@@ -462,13 +465,7 @@ namespace Galtarix.AscentCaptureModule
 
         public FolderClass this[string strName]
         {
-            get
-            {
-                FolderClass o = m_oItems.Find(f => string.Equals(f.Name, strName, StringComparison.OrdinalIgnoreCase));
-                if (o == null)
-                    throw ImportError.Make(ImportError.NoFolderClass, "No folder class " + strName + ".");
-                return o;
-            }
+            get { return ByName(f => f.Name, strName, ImportError.NoFolderClass, "folder class"); }
         }
     }
 
@@ -628,13 +625,7 @@ namespace Galtarix.AscentCaptureModule
 
         public Table this[string strName]
         {
-            get
-            {
-                Table o = m_oItems.Find(t => string.Equals(t.Name, strName, StringComparison.OrdinalIgnoreCase));
-                if (o == null)
-                    throw ImportError.Make(ImportError.NoTable, "No table " + strName + ".");
-                return o;
-            }
+            get { return ByName(t => t.Name, strName, ImportError.NoTable, "table"); }
         }
     }
 
@@ -732,13 +723,7 @@ namespace Galtarix.AscentCaptureModule
 
         public IndexField this[string strName]
         {
-            get
-            {
-                IndexField o = m_oItems.Find(f => string.Equals(f.Name, strName, StringComparison.OrdinalIgnoreCase));
-                if (o == null)
-                    throw ImportError.Make(ImportError.NoField, "No index field " + strName + ".");
-                return o;
-            }
+            get { return ByName(f => f.Name, strName, ImportError.NoField, "index field"); }
         }
     }
 
