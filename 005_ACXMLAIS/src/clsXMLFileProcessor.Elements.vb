@@ -88,18 +88,8 @@ Partial Public Class clsXMLFileProcessor
             End If
 
             For Each oBatchFieldElement As clsBatchFieldElement In oBatchElement.BatchFields
-                Dim oBatchField As IndexField = Nothing
                 oBatchFieldElement.ResetErrorInfo()
-                Try
-                    oBatchField = m_oBatch.BatchFields.Item(oBatchFieldElement.Name)
-                    oBatchField.Value = oBatchFieldElement.Value
-                Catch ex As COMException
-                    If oBatchField Is Nothing Then
-                        ElementErrorProcess(DorvolinAIErr.DorvolinAIErrNoFieldName, oBatchFieldElement, oBatchFieldElement.Name)
-                    Else
-                        ElementErrorProcess(DorvolinAIErr.DorvolinAIErrBadFieldValue, oBatchFieldElement, oBatchFieldElement.Value)
-                    End If
-                End Try
+                FieldValueProcess(m_oBatch.BatchFields, oBatchFieldElement, oBatchFieldElement.Name, oBatchFieldElement.Value)
             Next
             For Each oBatchField As IndexField In m_oBatch.BatchFields
                 If oBatchField.Required And oBatchField.Value = "" Then
@@ -331,19 +321,27 @@ Partial Public Class clsXMLFileProcessor
     ''' the batch.
     ''' </summary>
     Private Sub ExpectedBatchTotalProcess(ByVal oExpectedBatchTotalElement As clsExpBatchTotalElement)
-        Dim oTotal As IndexField = Nothing
         oExpectedBatchTotalElement.ResetErrorInfo()
         If Not oExpectedBatchTotalElement.ValueSpecified Then
             ErrorThrow(DorvolinAIErr.DorvolinAIErrReqExpBatchTotal, InternalElementErrorProcess(DorvolinAIErr.DorvolinAIErrReqExpBatchTotal, oExpectedBatchTotalElement, oExpectedBatchTotalElement.Name))
         End If
+        FieldValueProcess(m_oBatch.ExpectedBatchTotals, oExpectedBatchTotalElement, oExpectedBatchTotalElement.Name, oExpectedBatchTotalElement.Value)
+    End Sub
+
+    ''' <summary>
+    ''' Sets a batch field or expected total by name. A name the batch lacks and a value the field
+    ''' refuses are errors of the element: a missing field name, a bad value.
+    ''' </summary>
+    Private Sub FieldValueProcess(ByVal oFields As IndexFields, ByVal oElement As clsXmlAIElement, ByVal strName As String, ByVal strValue As String)
+        Dim oField As IndexField = Nothing
         Try
-            oTotal = m_oBatch.ExpectedBatchTotals.Item(oExpectedBatchTotalElement.Name)
-            oTotal.Value = oExpectedBatchTotalElement.Value
+            oField = oFields.Item(strName)
+            oField.Value = strValue
         Catch ex As COMException
-            If oTotal Is Nothing Then
-                ElementErrorProcess(DorvolinAIErr.DorvolinAIErrNoFieldName, oExpectedBatchTotalElement, oExpectedBatchTotalElement.Name)
+            If oField Is Nothing Then
+                ElementErrorProcess(DorvolinAIErr.DorvolinAIErrNoFieldName, oElement, strName)
             Else
-                ElementErrorProcess(DorvolinAIErr.DorvolinAIErrBadFieldValue, oExpectedBatchTotalElement, oExpectedBatchTotalElement.Value)
+                ElementErrorProcess(DorvolinAIErr.DorvolinAIErrBadFieldValue, oElement, strValue)
             End If
         End Try
     End Sub
