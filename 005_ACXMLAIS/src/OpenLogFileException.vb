@@ -7,8 +7,4 @@ Public Class OpenLogFileException
     Public Sub New(ByVal message As String)
         MyBase.New(message)
     End Sub
-
-    Public Sub New(ByVal message As String, ByVal innerException As Exception)
-        MyBase.New(message, innerException)
-    End Sub
 End Class
