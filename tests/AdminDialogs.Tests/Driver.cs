@@ -94,13 +94,11 @@ namespace AdminDialogs.Tests
         }
 
         /// <summary>Writes a data file in the folder and makes it the one in use.</summary>
-        public string Use(string strXml, string strName)
+        public void Use(string strXml, string strName)
         {
             string strPath = Path.Combine(Folder, strName);
-            if (strXml != null)
-                File.WriteAllText(strPath, strXml);
+            File.WriteAllText(strPath, strXml);
             Environment.SetEnvironmentVariable(CaptureData.PathVariable, strPath);
-            return strPath;
         }
 
         public string Cab
