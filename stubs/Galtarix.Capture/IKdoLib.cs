@@ -5,13 +5,9 @@ using Galtarix.Capture;
 
 namespace Galtarix.IKdoLib
 {
-    public partial interface IKdoDatabase
+    public partial class KdoDatabase
     {
-    }
-
-    public partial class KdoDatabase : IKdoDatabase
-    {
-        private XmlDocument m_oData;
+        private readonly XmlDocument m_oData;
 
         public KdoDatabase() : this(CaptureData.Load()) { }
 
@@ -24,7 +20,6 @@ namespace Galtarix.IKdoLib
         public XmlDocument Data
         {
             get { return m_oData; }
-            set { m_oData = value; }
         }
 
         /// <summary>Writes the handle's data back to the data file.</summary>

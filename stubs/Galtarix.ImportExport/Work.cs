@@ -51,9 +51,9 @@ namespace Galtarix.AscentCapture.ImportExport
         /// <summary>Told of each step of a transfer (frmMain shows them).</summary>
         internal event Action<string> Progress;
 
-        public void SetDatabase(IKdoDatabase oDatabase)
+        public void SetDatabase(KdoDatabase oDatabase)
         {
-            m_oDatabase = (KdoDatabase)oDatabase;
+            m_oDatabase = oDatabase;
         }
 
         private string ExportFolder
