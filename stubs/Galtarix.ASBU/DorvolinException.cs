@@ -12,11 +12,6 @@ namespace Galtarix.ASBU.Error
             m_nError = nError;
         }
 
-        public DorvolinException(int nError, string strMessage, Exception oInner) : base(strMessage, oInner)
-        {
-            m_nError = nError;
-        }
-
         /// <summary>The capture application's error number.</summary>
         public int Error
         {

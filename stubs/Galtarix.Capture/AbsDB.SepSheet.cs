@@ -14,8 +14,6 @@ namespace Galtarix.AbsDB
     public partial class CAbsLogin
     {
         private bool m_bLoggedIn;
-        private string m_strAppName = "";
-        private string m_strAppVersion = "";
 
         /// <summary>
         /// Logs in. An empty user name is the logged-on system user; a named user must be in the
@@ -33,21 +31,9 @@ namespace Galtarix.AbsDB
             m_bLoggedIn = true;
         }
 
-        /// <summary>Names the application that uses this login.</summary>
+        /// <summary>Names the application that uses this login; the stand-in keeps no record of it.</summary>
         public void SetAppInfo(string strAppName, string strAppVersion)
         {
-            m_strAppName = strAppName;
-            m_strAppVersion = strAppVersion;
-        }
-
-        public string AppName
-        {
-            get { return m_strAppName; }
-        }
-
-        public string AppVersion
-        {
-            get { return m_strAppVersion; }
         }
 
         /// <summary>An administration session over the data file as it stands now.</summary>
@@ -323,11 +309,6 @@ namespace Galtarix.AbsDB
     public class AbsFormDef : AbsObject
     {
         public AbsFormDef(XmlElement oElement) : base(oElement) { }
-
-        public int FormDefID
-        {
-            get { return Id; }
-        }
     }
 
     public class AbsFormDefColl : AbsColl<AbsFormDef>

@@ -10,12 +10,9 @@ namespace Galtarix.AscentCapture.UserInterface
 {
     public class AboutBoxForm : Form
     {
-        private readonly int m_nResourceID;
-
         /// <summary>nResourceID: the program's entry in the capture application's string table.</summary>
         public AboutBoxForm(int nResourceID)
         {
-            m_nResourceID = nResourceID;
             Assembly oAssembly = Assembly.GetEntryAssembly() ?? Assembly.GetCallingAssembly();
             string strTitle = Attribute<AssemblyTitleAttribute>(oAssembly, a => a.Title) ?? oAssembly.GetName().Name;
             string strCopyright = Attribute<AssemblyCopyrightAttribute>(oAssembly, a => a.Copyright) ?? "";
@@ -43,11 +40,6 @@ namespace Galtarix.AscentCapture.UserInterface
             Controls.Add(oOK);
             AcceptButton = oOK;
             CancelButton = oOK;
-        }
-
-        public int ResourceID
-        {
-            get { return m_nResourceID; }
         }
 
         private static string Attribute<T>(Assembly oAssembly, Func<T, string> fnValue) where T : Attribute

@@ -1,5 +1,5 @@
 // Stand-in for the VBA Collection (outside code, a COM class of the VBA library): over
-// Microsoft.VisualBasic.Collection, 1-based, items found by position or by key.
+// Microsoft.VisualBasic.Collection, items found by key.
 using System.Collections;
 
 namespace Galtarix.VBA.Interop
@@ -18,11 +18,6 @@ namespace Galtarix.VBA.Interop
             get { return m_oItems.Count; }
         }
 
-        public object this[int Index]
-        {
-            get { return m_oItems[Index]; }
-        }
-
         public object this[string Key]
         {
             get { return m_oItems[Key]; }
@@ -31,21 +26,6 @@ namespace Galtarix.VBA.Interop
         public bool Contains(string Key)
         {
             return m_oItems.Contains(Key);
-        }
-
-        public void Remove(int Index)
-        {
-            m_oItems.Remove(Index);
-        }
-
-        public void Remove(string Key)
-        {
-            m_oItems.Remove(Key);
-        }
-
-        public void Clear()
-        {
-            m_oItems.Clear();
         }
 
         public IEnumerator GetEnumerator()
