@@ -34,7 +34,6 @@ Partial Public Class clsXMLFileProcessor
     ''' are deleted on error, else closed with what it has. A batch already processed is passed over.
     ''' </summary>
     Private Sub BatchProcess(ByVal oBatchElement As clsBatchElement)
-        m_oBatchElement = oBatchElement
         oBatchElement.ResetErrorInfo()
         If oBatchElement.Processed Then Exit Sub
         FireProcessingBatch(oBatchElement.Name, oBatchElement.BatchClassName)
@@ -143,9 +142,7 @@ Partial Public Class clsXMLFileProcessor
             ' The batch's image files join the processed ones (deleted with the file by /delsuccess).
             m_oFileCache.ClearCache(False)
             m_oDocument = Nothing
-            m_oPage = Nothing
             Utility.FinalReleaseComObject(m_oBatch)
-            m_oBatchElement = Nothing
         End Try
     End Sub
 
@@ -226,8 +223,9 @@ Partial Public Class clsXMLFileProcessor
             oPages = m_oFileCache.ProcessPagesFromNextFile(m_oBatch, bDocumentPage)
             If bDocumentPage And m_oBatch.SingleDocProcessing Then
                 oPages = New List(Of Page)
+                Dim oDocumentPages As Pages = m_oDocument.Pages
                 For lPage As Integer = lPageCount + 1 To m_oDocument.PageCount
-                    oPages.Add(m_oDocument.Pages.Item(lPage))
+                    oPages.Add(oDocumentPages.Item(lPage))
                 Next
             End If
         Catch ex As COMException
@@ -353,7 +351,6 @@ Partial Public Class clsXMLFileProcessor
     ''' </summary>
     Private Function InternalElementErrorProcess(ByVal lErrorCode As DorvolinAIErr, ByVal oElement As clsXmlAIElement, ByVal strParameter As String) As String
         Dim strMessage As String = New ErrorFormatter().Format(lErrorCode, strParameter)
-        m_strLastError = strMessage
         oElement.SetErrorInfo(lErrorCode, strMessage)
         ErrorProcess(lErrorCode, strMessage)
         Return strMessage
