@@ -96,7 +96,7 @@ Partial Class frmMain
         Dim position As Single = If(right, width - margin, width / 2)
         printer = New Printer(g, position)
         Dim print As PrintDelegate = If(right, New PrintDelegate(AddressOf printer.PrintRight), New PrintDelegate(AddressOf printer.PrintCenter))
-        y += TwipsToInches(m_marginTwips) / 2
+        y += margin / 2
 
         Dim batch As BatchClassComboBoxItem = TryCast(cboBatch.SelectedItem, BatchClassComboBoxItem)
         Dim form As FormClassComboBoxItem = Nothing
@@ -135,14 +135,14 @@ Partial Class frmMain
             Dim barcodeWidth As Single = TwipsToInches(m_barcodeWidthTwips)
             Dim barcodeHeight As Single = TwipsToInches(m_barcodeHeightTwips)
             Dim left As Single = If(right, position - barcodeWidth, position - barcodeWidth / 2)
-            y += TwipsToInches(m_marginTwips) / 4
+            y += margin / 4
             SetBarcodeCaption(TruncateCaption(caption))
             barcode.PrintBarcode(g, InchesToTwips(left), InchesToTwips(y), InchesToTwips(barcodeWidth), InchesToTwips(barcodeHeight))
             y += barcodeHeight
             print(String.Format(My.Resources.strTypeBarcode, My.Resources.strCode128), m_font8, y)
         End If
 
-        y += TwipsToInches(m_marginTwips) / 2
+        y += margin / 2
         print(My.Resources.strSeparatorSheetDescription, m_font8, y)
         print(String.Format(My.Resources.strPrintedOn, DateTime.Now), m_font8, y)
     End Sub
