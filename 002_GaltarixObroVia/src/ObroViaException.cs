@@ -10,13 +10,11 @@ namespace Galtarix.ObroVia
 	{
 		private const int cm_nFacility = unchecked((int)0x80040000);
 
-		private readonly ObroViaErrorEnum m_eError;
 		private readonly string m_strStackTrace;
 
 		public ObroViaException(ObroViaErrorEnum eError, string strMessage, string strSource, string strStackTrace)
 			: base(strMessage)
 		{
-			m_eError = eError;
 			m_strStackTrace = strStackTrace;
 			Source = strSource;
 			HResult = cm_nFacility | (int)eError;
@@ -25,18 +23,12 @@ namespace Galtarix.ObroVia
 		public ObroViaException(ObroViaErrorEnum eError, string strMessage, Exception oInner)
 			: base(strMessage, oInner)
 		{
-			m_eError = eError;
 			HResult = cm_nFacility | (int)eError;
 		}
 
 		public int ErrorCode
 		{
 			get { return HResult; }
-		}
-
-		public ObroViaErrorEnum Error
-		{
-			get { return m_eError; }
 		}
 
 		public override string StackTrace
