@@ -8,21 +8,18 @@ namespace Galtarix.ObroVia.Dbms.MsSql
 	/// <summary>
 	/// Connection to a SQL Server database through System.Data.SqlClient.
 	/// </summary>
-	internal class Connection : DorvolinConnection
+	internal class Connection : EngineConnection
 	{
 		private const int cm_nLoginFailed = 18456;
 
-		private readonly int m_nCommandTimeout;
-		private SqlTransaction m_oTransaction;
 		private string m_strConnectionString;
 
 		internal Connection(int nCommandTimeout) : this("", nCommandTimeout)
 		{
 		}
 
-		internal Connection(string strConnectionString, int nCommandTimeout)
+		internal Connection(string strConnectionString, int nCommandTimeout) : base(nCommandTimeout)
 		{
-			m_nCommandTimeout = nCommandTimeout;
 			m_strConnectionString = strConnectionString;
 			m_oConnection = new SqlConnection(strConnectionString);
 		}
@@ -120,7 +117,7 @@ namespace Galtarix.ObroVia.Dbms.MsSql
 			{
 				Open();
 				string strDatabase = oConfig.DatabaseName;
-				using (SqlCommand oCommand = NewCommand("SELECT DB_ID(@name)", CommandType.Text))
+				using (SqlCommand oCommand = (SqlCommand)NewCommand("SELECT DB_ID(@name)", CommandType.Text))
 				{
 					oCommand.Parameters.AddWithValue("@name", strDatabase);
 					if (oCommand.ExecuteScalar() is DBNull)
@@ -148,83 +145,12 @@ namespace Galtarix.ObroVia.Dbms.MsSql
 			}
 		}
 
-		public override bool IsOpen()
-		{
-			return m_oConnection.State == ConnectionState.Open;
-		}
-
-		public override void BeginTransaction()
-		{
-			if (null != m_oTransaction)
-				MsSqlException.Raise(ObroViaErrorEnum.E_DB_NO_NESTED_TRANSACTIONS);
-			try
-			{
-				m_oTransaction = SqlConnection.BeginTransaction();
-			}
-			catch (Exception oEx)
-			{
-				MsSqlException.Raise(ObroViaErrorEnum.E_DB_TRANSACTION_BEGIN_FAILED, oEx);
-			}
-		}
-
-		public override void CommitTransaction()
-		{
-			if (null == m_oTransaction)
-				MsSqlException.Raise(ObroViaErrorEnum.E_DB_NO_TRANSACTION);
-			try
-			{
-				m_oTransaction.Commit();
-				m_oTransaction = null;
-			}
-			catch (Exception oEx)
-			{
-				MsSqlException.Raise(ObroViaErrorEnum.E_DB_TRANSACTION_COMMIT_FAILED, oEx);
-			}
-		}
-
-		public override void RollbackTransaction()
-		{
-			if (null == m_oTransaction)
-				MsSqlException.Raise(ObroViaErrorEnum.E_DB_NO_TRANSACTION);
-			try
-			{
-				m_oTransaction.Rollback();
-			}
-			catch (Exception oEx)
-			{
-				MsSqlException.Raise(ObroViaErrorEnum.E_DB_TRANSACTION_ROLLBACK_FAILED, oEx);
-			}
-			finally
-			{
-				m_oTransaction = null;
-			}
-		}
-
-		public override bool IsInTransaction()
-		{
-			return null != m_oTransaction;
-		}
-
-		public override int Execute(string strSQL, bool bWantReturn)
-		{
-			SqlCommand oCommand = NewCommand(strSQL, CommandType.Text);
-			try
-			{
-				return oCommand.ExecuteNonQuery();
-			}
-			catch (Exception oEx)
-			{
-				MsSqlException.Raise(ObroViaErrorEnum.E_SQL_EXEC_FAILED, oEx, oCommand);
-				return 0;
-			}
-		}
-
 		/// <summary>
 		/// Change a login's password (sp_password); the connection opens with the new one hereafter.
 		/// </summary>
 		public override void ChangePassword(string strUserID, string strOld, string strNew)
 		{
-			SqlCommand oCommand = NewCommand("sp_password", CommandType.StoredProcedure);
+			SqlCommand oCommand = (SqlCommand)NewCommand("sp_password", CommandType.StoredProcedure);
 			try
 			{
 				oCommand.Parameters.AddWithValue("@old", strOld);
@@ -245,11 +171,6 @@ namespace Galtarix.ObroVia.Dbms.MsSql
 			}
 		}
 
-		public override IDorvolinDataReader GetDataReader(string strSQL)
-		{
-			return Reader(NewCommand(strSQL, CommandType.Text));
-		}
-
 		public override string[] GetSchema()
 		{
 			return new SchemaGetter(this).GetSchema();
@@ -262,25 +183,9 @@ namespace Galtarix.ObroVia.Dbms.MsSql
 				m_oConnection.ConnectionString = strConnectionString;
 		}
 
-		private IDorvolinDataReader Reader(SqlCommand oCommand)
+		protected override void RaiseError(ObroViaErrorEnum eError, Exception oException, IDbCommand oCommand)
 		{
-			try
-			{
-				return new DorvolinDataReader(oCommand.ExecuteReader());
-			}
-			catch (Exception oEx)
-			{
-				MsSqlException.Raise(ObroViaErrorEnum.E_GET_DATAREADER_FAILED, oEx, oCommand);
-				return null;
-			}
-		}
-
-		private SqlCommand NewCommand(string strText, CommandType eType)
-		{
-			SqlCommand oCommand = new SqlCommand(strText, SqlConnection, m_oTransaction);
-			oCommand.CommandType = eType;
-			oCommand.CommandTimeout = m_nCommandTimeout;
-			return oCommand;
+			MsSqlException.Raise(eError, oException, oCommand);
 		}
 	}
 }
