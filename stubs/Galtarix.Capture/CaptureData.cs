@@ -44,22 +44,17 @@
 using System;
 using System.IO;
 using System.Xml;
+using Galtarix.ASBU.Configuration;
 
 namespace Galtarix.Capture
 {
     public static class CaptureData
     {
-        public const string PathVariable = "GALTARIX_CAPTURE_DATA";
+        public const string PathVariable = AscentInfo.CaptureDataVariable;
 
         public static string FilePath
         {
-            get
-            {
-                string path = Environment.GetEnvironmentVariable(PathVariable);
-                if (string.IsNullOrEmpty(path))
-                    path = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "CaptureData.xml");
-                return path;
-            }
+            get { return AscentInfo.CaptureDataFile; }
         }
 
         /// <summary>Reads the data file; an absent file gives an empty setup.</summary>

@@ -11,12 +11,6 @@ namespace Galtarix.AscentCapture.UserInterface
 {
     public class HelpForm : Form
     {
-        /// <summary>The application's help file, in the Help folder of the server folder.</summary>
-        public static string HelpFile
-        {
-            get { return Path.Combine(AscentInfo.ServerPath, "Help", "Capture.chm"); }
-        }
-
         /// <summary>The topic that ShowHelpTopic opened last (0: none).</summary>
         public int ShownHelpTopic { get; private set; }
 
@@ -25,7 +19,7 @@ namespace Galtarix.AscentCapture.UserInterface
         public void ShowHelpTopic(int nTopicID)
         {
             ShownHelpTopic = nTopicID;
-            Help.ShowHelp(this, HelpFile, nTopicID.ToString());
+            Help.ShowHelp(this, AscentInfo.HelpFile, nTopicID.ToString());
         }
     }
 

@@ -155,18 +155,12 @@ namespace Galtarix.ReleaseLib
 
     public static class Help
     {
-        /// <summary>The application's help file, in the Help folder of the server folder.</summary>
-        public static string HelpFile
-        {
-            get { return Path.Combine(AscentInfo.ServerPath, "Help", "Capture.chm"); }
-        }
-
         /// <summary>Opens the help topic of that id. Mono leaves ShowHelp with a HelpNavigator empty; ShowHelp with the
         /// file and a topic starts the viewer named by MONO_HELP_VIEWER (chmsee by default) on "file::/topic", or says
         /// that the help viewer could not load.</summary>
         public static void Show(int nTopicID)
         {
-            System.Windows.Forms.Help.ShowHelp(null, HelpFile, nTopicID.ToString());
+            System.Windows.Forms.Help.ShowHelp(null, AscentInfo.HelpFile, nTopicID.ToString());
         }
     }
 }
