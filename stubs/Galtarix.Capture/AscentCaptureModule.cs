@@ -30,14 +30,6 @@ namespace Galtarix.AscentCaptureModule
         {
             return new COMException(strMessage, unchecked((int)0x800A0000) | nCode);
         }
-
-        internal static XmlElement Named(XmlNode oParent, string strPath, string strName)
-        {
-            foreach (XmlElement e in oParent.SelectNodes(strPath))
-                if (string.Equals(e.GetAttribute("Name"), strName, StringComparison.OrdinalIgnoreCase))
-                    return e;
-            return null;
-        }
     }
 
     public class ImportLogin
@@ -60,7 +52,7 @@ namespace Galtarix.AscentCaptureModule
             XmlElement oSetup = CaptureData.Setup(oData);
             if (oSetup.SelectNodes("Users/User").Count > 0)
             {
-                XmlElement oUser = ImportError.Named(oSetup, "Users/User", strUserID ?? "");
+                XmlElement oUser = CaptureData.Named(oSetup, "Users/User", strUserID ?? "");
                 if (oUser == null || oUser.GetAttribute("Password") != (strPassword ?? ""))
                     throw ImportError.Make(ImportError.NoUser, "Unknown user ID or wrong password.");
                 if (oUser.GetAttribute("Admin") != "true")
@@ -93,7 +85,7 @@ namespace Galtarix.AscentCaptureModule
         /// <summary>A new open batch of that batch class; an empty name is made from the class and the batch id.</summary>
         public Batch CreateBatch(string strBatchClassName, string strBatchName)
         {
-            XmlElement oClass = ImportError.Named(CaptureData.Setup(Data), "BatchClasses/BatchClass", strBatchClassName ?? "");
+            XmlElement oClass = CaptureData.Named(CaptureData.Setup(Data), "BatchClasses/BatchClass", strBatchClassName ?? "");
             if (oClass == null)
                 throw ImportError.Make(ImportError.NoBatchClass, "No batch class " + strBatchClassName + ".");
             int nId = CaptureData.NextId(Data);
@@ -101,7 +93,7 @@ namespace Galtarix.AscentCaptureModule
                 strBatchName = oClass.GetAttribute("Name") + " " + nId.ToString(CultureInfo.InvariantCulture);
             if (strBatchName.Length > 32 || strBatchName.IndexOfAny("\\/:*?\"<>|".ToCharArray()) >= 0)
                 throw ImportError.Make(ImportError.BadBatchName, "Bad batch name " + strBatchName + ".");
-            if (ImportError.Named(CaptureData.Batches(Data), "Batch", strBatchName) != null)
+            if (CaptureData.Named(CaptureData.Batches(Data), "Batch", strBatchName) != null)
                 throw ImportError.Make(ImportError.DuplicateBatchName, "A batch " + strBatchName + " exists.");
             XmlElement e = Data.CreateElement("Batch");
             e.SetAttribute("Id", nId.ToString(CultureInfo.InvariantCulture));
@@ -197,7 +189,7 @@ namespace Galtarix.AscentCaptureModule
         {
             foreach (XmlElement oRef in m_oClass.SelectNodes("DocumentClass"))
             {
-                XmlElement oClass = ImportError.Named(Setup, "DocumentClasses/DocumentClass", oRef.GetAttribute("Name"));
+                XmlElement oClass = CaptureData.Named(Setup, "DocumentClasses/DocumentClass", oRef.GetAttribute("Name"));
                 if (oClass != null)
                     yield return oClass;
             }
@@ -223,7 +215,7 @@ namespace Galtarix.AscentCaptureModule
                 List<FolderClass> oItems = new List<FolderClass>();
                 foreach (XmlElement oRef in m_oClass.SelectNodes("FolderClass"))
                 {
-                    XmlElement oClass = ImportError.Named(Setup, "FolderClasses/FolderClass", oRef.GetAttribute("Name"));
+                    XmlElement oClass = CaptureData.Named(Setup, "FolderClasses/FolderClass", oRef.GetAttribute("Name"));
                     if (oClass != null)
                         oItems.Add(new FolderClass(oClass));
                 }
@@ -539,7 +531,7 @@ namespace Galtarix.AscentCaptureModule
 
         private XmlElement Class
         {
-            get { return ImportError.Named(m_oBatch.Setup, "DocumentClasses/DocumentClass", Element.GetAttribute("DocumentClass")); }
+            get { return CaptureData.Named(m_oBatch.Setup, "DocumentClasses/DocumentClass", Element.GetAttribute("DocumentClass")); }
         }
 
         public IndexFields IndexFields
@@ -558,7 +550,7 @@ namespace Galtarix.AscentCaptureModule
                 List<Table> oItems = new List<Table>();
                 XmlElement oClass = Class;
                 foreach (XmlElement e in CaptureData.Child(Element, "Tables").SelectNodes("Table"))
-                    oItems.Add(new Table(m_oBatch, e, ImportError.Named(oClass, "Tables/Table", e.GetAttribute("Name"))));
+                    oItems.Add(new Table(m_oBatch, e, CaptureData.Named(oClass, "Tables/Table", e.GetAttribute("Name"))));
                 return new Tables(oItems);
             }
         }
@@ -592,7 +584,7 @@ namespace Galtarix.AscentCaptureModule
             {
                 if (!Element.HasAttribute("FolderClass"))
                     return null;
-                XmlElement e = ImportError.Named(m_oBatch.Setup, "FolderClasses/FolderClass", Element.GetAttribute("FolderClass"));
+                XmlElement e = CaptureData.Named(m_oBatch.Setup, "FolderClasses/FolderClass", Element.GetAttribute("FolderClass"));
                 return e == null ? null : new FolderClass(e);
             }
         }
@@ -660,7 +652,7 @@ namespace Galtarix.AscentCaptureModule
         /// <summary>True when the table has a column of that name.</summary>
         public bool HasField(string strName)
         {
-            return m_oDefinition != null && ImportError.Named(m_oDefinition, "Field", strName) != null;
+            return m_oDefinition != null && CaptureData.Named(m_oDefinition, "Field", strName) != null;
         }
 
         /// <summary>A new row, its fields at their defaults, after the given row (first when Nothing).</summary>
@@ -703,7 +695,7 @@ namespace Galtarix.AscentCaptureModule
                 return;
             foreach (XmlElement oDef in oDefinitions)
             {
-                XmlElement e = ImportError.Named(oContainer, "Field", oDef.GetAttribute("Name"));
+                XmlElement e = CaptureData.Named(oContainer, "Field", oDef.GetAttribute("Name"));
                 if (e != null)
                     m_oItems.Add(new IndexField(oBatch, e, oDef));
             }
@@ -754,7 +746,7 @@ namespace Galtarix.AscentCaptureModule
             set
             {
                 value = value ?? "";
-                XmlElement oType = ImportError.Named(m_oBatch.Setup, "FieldTypes/FieldType", m_oDefinition.GetAttribute("FieldType"));
+                XmlElement oType = CaptureData.Named(m_oBatch.Setup, "FieldTypes/FieldType", m_oDefinition.GetAttribute("FieldType"));
                 if (oType != null && value.Length > 0)
                 {
                     int nLength, nType;

@@ -84,6 +84,15 @@ namespace Galtarix.Capture
             return child;
         }
 
+        /// <summary>The first element on that path whose Name is the name (names compare without case), or null.</summary>
+        public static XmlElement Named(XmlNode parent, string path, string name)
+        {
+            foreach (XmlElement e in parent.SelectNodes(path))
+                if (string.Equals(e.GetAttribute("Name"), name, StringComparison.OrdinalIgnoreCase))
+                    return e;
+            return null;
+        }
+
         public static XmlElement Setup(XmlDocument doc) { return Child(doc.DocumentElement, "Setup"); }
 
         public static XmlElement Batches(XmlDocument doc) { return Child(doc.DocumentElement, "Batches"); }

@@ -282,11 +282,7 @@ namespace Galtarix.DBCopy.Server
         /// <summary>The object of that table and name (names compare without case), or null.</summary>
         private static XmlElement Find(XmlElement oSetup, string strTable, string strName)
         {
-            string strPath = strTable == "User" ? "Users/User" : s_oTables[strTable] + "/" + strTable;
-            foreach (XmlElement e in oSetup.SelectNodes(strPath))
-                if (string.Equals(e.GetAttribute("Name"), strName, StringComparison.OrdinalIgnoreCase))
-                    return e;
-            return null;
+            return CaptureData.Named(oSetup, strTable == "User" ? "Users/User" : s_oTables[strTable] + "/" + strTable, strName);
         }
 
         private static string TableOf(string strTable)
