@@ -86,25 +86,28 @@ namespace Galtarix.AbsDB
         public AbsDocumentDefColl GetDocumentDefColl(int nFlags, AbsCollType eType)
         {
             List<AbsDocumentDef> oDefs = new List<AbsDocumentDef>();
-            foreach (XmlElement e in Element.SelectNodes("DocumentClass"))
-            {
-                XmlElement oDef = (XmlElement)Setup.SelectSingleNode("DocumentClasses/DocumentClass[@Name=$n]".Replace("$n", Quote(e.GetAttribute("Name"))));
-                if (oDef != null)
-                    oDefs.Add(new AbsDocumentDef(oDef));
-            }
+            foreach (XmlElement oDef in UsedClasses("DocumentClass", "DocumentClasses/DocumentClass"))
+                oDefs.Add(new AbsDocumentDef(oDef));
             return new AbsDocumentDefColl(oDefs);
         }
 
         public AbsFolderDefColl GetFolderDefColl(int nFlags, AbsCollType eType)
         {
             List<AbsFolderDef> oDefs = new List<AbsFolderDef>();
-            foreach (XmlElement e in Element.SelectNodes("FolderClass"))
-            {
-                XmlElement oDef = (XmlElement)Setup.SelectSingleNode("FolderClasses/FolderClass[@Name=$n]".Replace("$n", Quote(e.GetAttribute("Name"))));
-                if (oDef != null)
-                    oDefs.Add(new AbsFolderDef(oDef));
-            }
+            foreach (XmlElement oDef in UsedClasses("FolderClass", "FolderClasses/FolderClass"))
+                oDefs.Add(new AbsFolderDef(oDef));
             return new AbsFolderDefColl(oDefs);
+        }
+
+        /// <summary>The setup's classes that the batch class names in its strRef children (by exact name), in their order.</summary>
+        private IEnumerable<XmlElement> UsedClasses(string strRef, string strSetupPath)
+        {
+            foreach (XmlElement e in Element.SelectNodes(strRef))
+            {
+                XmlElement oDef = (XmlElement)Setup.SelectSingleNode(strSetupPath + "[@Name=" + Quote(e.GetAttribute("Name")) + "]");
+                if (oDef != null)
+                    yield return oDef;
+            }
         }
 
         /// <summary>An XPath string literal of the value.</summary>
